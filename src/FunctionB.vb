@@ -9,6 +9,8 @@ Imports ADOX
 ''' returns a label; any other input is a label that is written into the code Sfuzui.
 ''' </summary>
 Module FunctionB
+    'コンボボックスのリストを開くメッセージ
+    Public Const CB_SHOWDROPDOWN As Integer = &H14F
 	
     '漢字コード変換　後発品の設定
 	Public Function InvKouhatuFunc(ByRef Sdata As String, ByRef Sfuzui As String) As String

@@ -355,7 +355,7 @@ Partial Module IndicateB
 #Region "Combo内容指定処理"
     '機能:Combo内容指定処理
 
-    Public Sub OtherComboSetIndi(ByRef st_ocsiCON As OleDbConnection, ByVal objCO As System.Windows.Forms.ComboBox, ByVal Iflug As Short, ByVal Bflug As Boolean, ByVal Iflug2 As Short, ByVal Iflug3 As Short, ByVal Sdata As String)
+    Public Sub OtherComboSetIndi(ByRef st_ocsiCON As OleDbConnection, ByVal objCO As System.Windows.Forms.ComboBox, ByVal Iflug As Short, ByVal Bflug As Boolean, ByVal Iflug2 As Short, ByVal Iflug3 As Short, Optional ByVal Sdata As String = "")
 
         Dim stSql(3) As String '"SELECT~FROM~WHERE~ORDER"
         Dim ocm_oCOM As OleDbCommand 'コマンド

@@ -680,21 +680,21 @@ Partial Public Class mainF
             ' where the other cases pass a per-slip value. A SHmainPrint outside 1 to 8 draws an
             ' empty page.
             Case 1 '調剤
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenTyu, PrintB.SImagnification, 2) '新たにFGをｧｲﾝﾃﾞｯｸｽを用意して作るより、同じ様式だからｨﾝﾃﾞｯｸｽを流用すればよい
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenTyu, SImagnification, 2) '新たにFGをｧｲﾝﾃﾞｯｸｽを用意して作るより、同じ様式だからｨﾝﾃﾞｯｸｽを流用すればよい
             Case 2 '内科調剤印刷
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, 280, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, 280, SImagnification, 2)
             Case 3 '発注書印刷
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenNou, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenNou, SImagnification, 2)
             Case 4 '返品伝票印刷
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenHen, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenHen, SImagnification, 2)
             Case 5
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenBun, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenBun, SImagnification, 2)
             Case 6
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenHai, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenHai, SImagnification, 2)
             Case 7
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenBunri, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenBunri, SImagnification, 2)
             Case 8
-                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenBunno, PrintB.SImagnification, 2)
+                aa_PrintMainFG(e, mainShowDGV, 10, 10, SIyoko, SIlenBunno, SImagnification, 2)
 
         End Select
     End Sub

@@ -32,7 +32,7 @@ Partial Public Class mainF
         Dim SIcenterX, SIcenterY As Single
         Dim Scontent As String = ""
 
-        PrintB.FontYomi(SIbairitu)
+        FontYomi(SIbairitu)
 
         '/**** 初期処理(E) *****************************************
 
@@ -101,7 +101,7 @@ Partial Public Class mainF
                 Scontent = "分割受領書"
         End Select
 
-        SIcenterX = PrintB.CenterX(e, Scontent, ObjContent, SItopX * SIbairitu, SIendX * SIbairitu)
+        SIcenterX = CenterX(e, Scontent, ObjContent, SItopX * SIbairitu, SIendX * SIbairitu)
         ' CInt rounds the title's Y to a whole unit; the other lines keep fractional positions.
         SIcenterY = CInt(SIpointY * SIbairitu)
         e.Graphics.DrawString(Scontent, ObjContent, ObjSyabrush, SIcenterX, SIcenterY)
@@ -112,7 +112,7 @@ Partial Public Class mainF
         ' CDate throws InvalidCastException when the date box does not hold a valid date, so the
         ' page stops before the date and anything below it is drawn.
         Scontent = Usefle.DateJapan(CDate(mainDateT.Text), 1)
-        SIcenterX = PrintB.RightX(e, Scontent, ObjContent, SIendX * SIbairitu)
+        SIcenterX = RightX(e, Scontent, ObjContent, SIendX * SIbairitu)
         SIcenterY = (SIpointY + 2) * SIbairitu
         e.Graphics.DrawString(Scontent, ObjContent, ObjSyabrush, SIcenterX, SIcenterY)
 
@@ -141,7 +141,7 @@ Partial Public Class mainF
         Select Case MainB.SHmainPrint
             Case 1
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 '-------fixグリッド
                 If CShort(Val(mainDiviCO.Text)) = 2 Then
@@ -149,7 +149,7 @@ Partial Public Class mainF
                     ' lines, which sit at offsets up to 27. The comma-terminated column list
                     ' differs by form, and for order forms also by division 2. SIpaseY gets its
                     ' value only from this call, and kinds 7 and 8 use it below the grid.
-                    If PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                    If PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                          CShort(12 * SIbairitu),
                         SItopX * SIbairitu,
                         (SItopY + 35) * SIbairitu,
@@ -166,7 +166,7 @@ Partial Public Class mainF
                     End If '-----------------fixグリッドチェック
                 Else
                     ' マグニフ=12
-                    PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                    PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                         CShort(12 * SIbairitu),
                         SItopX * SIbairitu,
                         (SItopY + 35) * SIbairitu,
@@ -190,14 +190,14 @@ Partial Public Class mainF
                 e.Graphics.DrawString(Scontent, ObjContent, ObjSyabrush, SIcenterX, SIcenterY)
 
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 75, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 75, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
             Case 3
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 '-------fixグリッド
-                If PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                If PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                                     CShort(12 * SIbairitu),
                 SItopX * SIbairitu,
                 (SItopY + 35) * SIbairitu,
@@ -212,10 +212,10 @@ Partial Public Class mainF
                 End If
             Case 4
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 '-------fixグリッド
-                If PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                If PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                                     CShort(12 * SIbairitu),
                 SItopX * SIbairitu,
                 (SItopY + 35) * SIbairitu,
@@ -230,10 +230,10 @@ Partial Public Class mainF
                 End If
             Case 5  '分割表
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 '-------fixグリッド
-                If PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                If PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                                     CShort(13 * SIbairitu),
                 SItopX * SIbairitu,
                 (SItopY + 35) * SIbairitu,
@@ -250,10 +250,10 @@ Partial Public Class mainF
 
             Case 6  '廃棄科
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 'fixグリッド
-                If PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                If PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                                     CShort(11 * SIbairitu),
                 SItopX * SIbairitu,
                 (SItopY + 35) * SIbairitu,
@@ -269,10 +269,10 @@ Partial Public Class mainF
 
             Case 7
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 '-------fixグリッド
-                PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                                 CShort(13 * SIbairitu),
                 SItopX * SIbairitu,
                 (SItopY + 35) * SIbairitu,
@@ -301,10 +301,10 @@ Partial Public Class mainF
 
             Case 8
                 '購入先欄
-                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, PrintB.SImagnification, 2)
+                aa_PrintMainOwner(e, 10, 10, SIyoko, InitialB.SIlenTyu, SImagnification, 2)
 
                 '-------fixグリッド
-                PrintB.PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
+                PrintDataGridViewSetHirei(e, ObjDGV, Me.Irow_count, Me.Ipage_count, Me.Irow_No, Me.DOcolSum, 0.1,
                                     CShort(12 * SIbairitu),
                 SItopX * SIbairitu,
                 (SItopY + 35) * SIbairitu,
@@ -350,7 +350,7 @@ Partial Public Class mainF
         Dim SIpointX, SIpointY As Single
         Dim Len As New PrintFontLen
 
-        PrintB.FontYomi(SIbairitu)
+        FontYomi(SIbairitu)
 
         Dim SIcenterX, SIcenterY As Single
         Dim SItitleYoko As String
@@ -454,7 +454,7 @@ Partial Public Class mainF
 
         Dim Len As New PrintFontLen
 
-        PrintB.FontYomi(SIbairitu)
+        FontYomi(SIbairitu)
 
         Dim SIcenterX, SIcenterY As Single
         Dim Scontent As String
@@ -501,7 +501,7 @@ Partial Public Class mainF
         Len = New PrintFontLen(Scontent, "ＭＳ Ｐゴシック", 10, CInt((SIendX - SItopX) * SIbairitu))
         ObjContent = Len.ChSiseFont(e)
 
-        SIcenterX = PrintB.CenterX(e, Scontent, ObjContent, SItopX, SIendX)
+        SIcenterX = CenterX(e, Scontent, ObjContent, SItopX, SIendX)
         SIcenterY = SItopY + (0.2) * SIbairitu
         g.DrawString(Scontent, ObjContent, ObjSyabrush, SIcenterX, SIcenterY)
         g = Nothing

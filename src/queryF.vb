@@ -1032,24 +1032,24 @@ ERR_BOX:
         If sqlCH.Checked = True Then
             SsumRow = ""
             If SHquMode = 2 Then
-                SHanser = EnterData1InOut(st_qeoCON, ST_tran, SWHtyouData(0), SWHcond(0), _
+                SHanser = EnterData1InOut(st_qeoCON, SWHtyouData(0), SWHcond(0), _
                                           SWHtyouData(1), SWHcond(1), SWHtyouData(2), _
                                           SWHcond(2), DTime(0), DTime(1), SWHcond(3), 0, _
                                           2, sqlCH.Checked, S_sql1, S_sql2, DT_Sql, SHhiduke, SHyakune)
             ElseIf SHquMode = 3 Then
-                SHanser = OutData1InOut(st_qeoCON, ST_tran, SWHtyouData(0), SWHcond(0), _
+                SHanser = OutData1InOut(st_qeoCON, SWHtyouData(0), SWHcond(0), _
                                         SWHtyouData(1), SWHcond(1), SWHtyouData(2), _
                                         SWHcond(2), DTime(0), DTime(1), SWHcond(3), 0, _
                                         2, sqlCH.Checked, S_sql1, S_sql2, DT_Sql, SHyakune, SHhiduke)
             End If
         Else
             If SHquMode = 2 Then
-                SHanser = EnterData1InOut(st_qeoCON, ST_tran, SWHtyouData(0), SWHcond(0), _
+                SHanser = EnterData1InOut(st_qeoCON, SWHtyouData(0), SWHcond(0), _
                                       SWHtyouData(1), SWHcond(1), SWHtyouData(2), _
                                       SWHcond(2), DTime(0), DTime(1), SWHcond(3), 4, _
                                       2, sqlCH.Checked, "", "", DT_Sql, SHyakune, SHhiduke)
             ElseIf SHquMode = 3 Then
-                SHanser = OutData1InOut(st_qeoCON, ST_tran, SWHtyouData(0), SWHcond(0), _
+                SHanser = OutData1InOut(st_qeoCON, SWHtyouData(0), SWHcond(0), _
                                         SWHtyouData(1), SWHcond(1), SWHtyouData(2), _
                                         SWHcond(2), DTime(0), DTime(1), SWHcond(3), 4, _
                                         2, sqlCH.Checked, "", "", DT_Sql, SHyakune, SHhiduke)
