@@ -1,0 +1,97 @@
+Imports System.Threading
+
+''' <summary>
+''' 画面を動かすテストの土台。画面はすべて一本の UI スレッドで動かす。
+''' メッセージボックスと InputBox には Answers の順に答え（ボタンの文字、InputBox は入力する文字）、
+''' 空のときは OK、Ignore、先頭のボタンの順に押す。出たメッセージは Messages に残る。
+''' それ以外のモーダル画面は Dialog に渡す。
+''' </summary>
+Public Module Gui
+    Public ReadOnly DataDir As String = Path.GetPathRoot(AppDomain.CurrentDomain.BaseDirectory) & "norvinex/ixteno"
+    Public ReadOnly Answers As New Queue(Of String)
+    Public ReadOnly Messages As New List(Of String)
+    Public Dialog As Action(Of Form)
+    Private uiThread As Thread
+    Private marshal As Control
+
+    ''' <summary>act を UI スレッドで実行する。中の例外はここで投げ直す。</summary>
+    Public Sub Ui(ByVal act As Action)
+        If uiThread Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            uiThread = New Thread(Sub()
+                                      marshal = New Control
+                                      marshal.CreateControl()
+                                      Dim tm As New System.Windows.Forms.Timer With {.Interval = 50}
+                                      AddHandler tm.Tick, AddressOf Answer
+                                      tm.Start()
+                                      ready.Set()
+                                      Application.Run()
+                                  End Sub)
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.IsBackground = True
+            uiThread.Start()
+            ready.WaitOne()
+        End If
+        Dim err As Exception = Nothing
+        marshal.Invoke(Sub()
+                           Try
+                               act()
+                           Catch ex As Exception
+                               err = ex
+                           End Try
+                       End Sub)
+        If err IsNot Nothing Then Throw New Exception(err.ToString(), err)
+    End Sub
+
+    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Modal OrElse Not f.Visible Then Continue For
+            Dim buttons = f.Controls.OfType(Of Button)().ToList()
+            Dim input = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                Dim want = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+                Dim b = If(buttons.FirstOrDefault(Function(x) x.Text = want),
+                           If(buttons.FirstOrDefault(Function(x) x.Text = "OK"),
+                              If(buttons.FirstOrDefault(Function(x) x.Text = "Ignore"), buttons(0))))
+                b.PerformClick()
+            ElseIf f.GetType() Is GetType(Form) AndAlso input IsNot Nothing Then
+                Messages.Add(f.Text)
+                If Answers.Count > 0 Then input.Text = Answers.Dequeue()
+                buttons.First(Function(x) x.Text = "OK").PerformClick()
+            ElseIf Dialog IsNot Nothing Then
+                Dim d = Dialog
+                Dialog = Nothing
+                d(f)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' 開いている画面を閉じ、データフォルダを空にして mainF（プログラムが起動する既定のインスタンス）を開く。
+    ''' 初回はそれまでのデータフォルダを ixteno.bak-日時 に退避する。
+    ''' </summary>
+    Public Function FreshMain() As mainF
+        Dim f As mainF = Nothing
+        Ui(Sub()
+               For Each o As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                   Answers.Enqueue("Yes")
+                   o.Close()
+                   o.Dispose()
+               Next
+               Answers.Clear()
+               For Each c In {MainB.stockConnect, MainB.medisConnect, MainB.reseConnect}
+                   c.Close()
+               Next
+               If Not fresh AndAlso Directory.Exists(DataDir) Then Directory.Move(DataDir, DataDir & ".bak-" & Format(Now, "yyyyMMddHHmmss"))
+               fresh = True
+               If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
+               Messages.Clear()
+               f = IxteNo.My.MyProject.Forms.mainF
+               f.Show()
+               Application.DoEvents()
+           End Sub)
+        Return f
+    End Function
+    Private fresh As Boolean
+End Module
