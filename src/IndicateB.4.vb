@@ -791,4 +791,92 @@ Partial Module IndicateB
         End With
     End Sub
 
+    ''' <summary>
+    ''' 分割付票・廃棄処分票・分割付票兼領収書・分割受領書のグリッドを Sdispose の Irow1 から Irow2 の行で作る。
+    ''' 納品書の並びの販売会社の後にロット（使用期限）の列を入れ、金額・税額・税込金額を 7・8・9 列にする。
+    ''' </summary>
+    Public Sub FG_mainBunkatuHaikiIndi(ByVal ObjF As System.Windows.Forms.Form, _
+                                       ByVal ObjDGV As System.Windows.Forms.DataGridView, _
+                                       ByVal Irow1 As Integer, ByVal Irow2 As Integer)
+
+        '分割付票・廃棄処分票印刷機能
+        '機能：グリット（分割付票・廃棄処分票の印刷）作成
+        '変数：ObjF(I)              ：フォームの設定
+        '      ObjDGV(O)            ：グリット
+        '      Irow1(I)             :起点
+        '      Irow2(I)             :終点
+
+        '領域の確保
+        Dim intArray(2) As Double
+
+        Dim ICci As Integer             'LOOP counter
+        Dim SHcount2 As Short       '数集計用
+        Dim Iwid() As Integer = {4, 26, 8, 11, 12, 6, 5, 7, 6, 8, 6}
+        Dim Stitle() As String = {"No", "医薬品名(形態)", "梱数 (単位)", "販売会社", "ロット (使用期限)", "単価", "数量", "金額", "税額", "税込金額", "備考"}
+        If TypeOf ObjDGV Is DataGridView = False Then Exit Sub
+
+        With ObjDGV
+
+            ClearDGVIndi(ObjDGV)
+
+            .Visible = False
+
+            ColCellStyleDGVIndi(ObjDGV, 30, _
+                                New Font("ＭＳ Ｐゴシック", 9, FontStyle.Regular), 20, _
+                                New Font("ＭＳ Ｐゴシック", 9, FontStyle.Regular), 1)
+
+            FixDGVIndi(ObjDGV)
+            .RowHeadersVisible = False
+
+            .ColumnCount = 11            '目検
+            .RowCount = Irow2 + 1 - Irow1
+
+            '列ヘッダーの設定（幅の合計はグリッド幅の99%）
+            For ICci = 0 To .ColumnCount - 1
+                .Columns(ICci).Width = CInt(.Width * Iwid(ICci) / 100)
+                .Columns(ICci).HeaderText = Stitle(ICci)
+                '名称・梱数・会社・ロット・備考は左、数値は右に寄せる
+                If ICci = 0 Or (ICci >= 5 And ICci <= 9) Then
+                    .Columns(ICci).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                Else
+                    .Columns(ICci).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                End If
+            Next ICci
+
+            'データの設定
+            SHcount2 = 0
+
+            For ICci = Irow1 To Irow2
+                SHcount2 = SHcount2 + 1
+                ObjDGV.Item(0, ICci).Value = CStr(SHcount2)
+                ObjDGV.Item(1, ICci).Value = Sdispose(2, ICci) & _
+                                             " (" & Sdispose(14, ICci) & ")"
+                ObjDGV.Item(2, ICci).Value = Sdispose(16, ICci) & " " & _
+                                             InvTaniFunc(Sdispose(5, ICci))
+                ObjDGV.Item(3, ICci).Value = Sdispose(13, ICci)
+                ObjDGV.Item(4, ICci).Value = Sdispose(18, ICci) & _
+                                             " (" & Sdispose(19, ICci) & ")"
+                ObjDGV.Item(5, ICci).Value = Sdispose(20, ICci)
+                ObjDGV.Item(6, ICci).Value = Sdispose(21, ICci)
+                '金額・税額は納品書と同じ計算
+                intArray(0) = Int(Val(Sdispose(20, ICci)) * _
+                                  Val(Sdispose(21, ICci)) + 0.5)
+                ObjDGV.Item(7, ICci).Value = CStr(intArray(0))
+                If Val(Sdispose(22, ICci)) <= intArray(0) Then
+                    intArray(1) = 0
+                Else
+                    intArray(1) = Val(Sdispose(22, ICci)) - intArray(0)
+                End If
+                ObjDGV.Item(8, ICci).Value = CStr(intArray(1))
+                ObjDGV.Item(9, ICci).Value = Sdispose(22, ICci)
+            Next ICci
+
+            For ICci = 0 To .ColumnCount - 1
+                .Columns(ICci).ReadOnly = True
+            Next ICci
+
+            .Visible = True
+        End With
+    End Sub
+
 End Module

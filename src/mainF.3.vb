@@ -986,10 +986,8 @@ ErrorProc:        ' ***** エラー発生時の処理 *****
             tableRBhe.Enabled = False
             tableRBbu.Enabled = False
             tableRBha.Enabled = False
-            ' tableRBburi and tableRBbuno have only their Checked value set in each mode. Their
-            ' Enabled state is never changed here.
-            tableRBburi.Checked = False
-            tableRBbuno.Checked = False
+            tableRBburi.Enabled = False
+            tableRBbuno.Enabled = False
             tableRBti.Checked = True
         ElseIf SHmode = 2 Then
             '定数品発注時での設定
@@ -999,8 +997,8 @@ ErrorProc:        ' ***** エラー発生時の処理 *****
             tableRBhe.Enabled = False
             tableRBbu.Enabled = False
             tableRBha.Enabled = False
-            tableRBburi.Checked = False
-            tableRBbuno.Checked = False
+            tableRBburi.Enabled = False
+            tableRBbuno.Enabled = False
         ElseIf SHmode = 3 Then
             '入荷、返品、廃棄の時の設定
             tableRBti.Enabled = False
@@ -1009,8 +1007,8 @@ ErrorProc:        ' ***** エラー発生時の処理 *****
             tableRBhe.Enabled = True
             tableRBbu.Enabled = True
             tableRBha.Enabled = True
-            tableRBburi.Checked = True
-            tableRBbuno.Checked = True
+            tableRBburi.Enabled = True
+            tableRBbuno.Enabled = True
         End If
     End Sub
 
