@@ -363,12 +363,14 @@ Module Usefle
     'テーブルにfield=valueの行があるか　渡されたコマンド(トランザクション付き)で調べる
     Public Function SameDataCmd(ByVal con As OleDbConnection, ByVal cmd As OleDbCommand, ByVal table As String, ByVal field As String, ByVal value As String) As Boolean
         If cmd.Connection Is Nothing Then cmd.Connection = con
-        cmd.CommandText = "SELECT COUNT(*) FROM " & table & " WHERE " & field & "=?"
+        cmd.CommandText = "SELECT " & field & " FROM " & table & " WHERE " & field & "=?"
         cmd.Parameters.Clear()
         cmd.Parameters.AddWithValue("@value", If(value, ""))
+        Dim rdr As OleDbDataReader = cmd.ExecuteReader()
         Try
-            Return CInt(cmd.ExecuteScalar()) > 0
+            Return rdr.Read()
         Finally
+            rdr.Close()
             cmd.Parameters.Clear()
         End Try
     End Function

@@ -48,6 +48,10 @@ Partial Public Class mainF
 
         ' This must run before the paths below, because they are all built on SinfoDir.
         FolderStockMain()
+        ' Serial.dat の前にデータフォルダを作る
+        If My.Computer.FileSystem.DirectoryExists(SinfoDir & "\AtData") = False Then
+            My.Computer.FileSystem.CreateDirectory(SinfoDir & "\AtData")
+        End If
 
         SreseDB_De = SinfoDir & "\AtData\Rese.mdb"
         SmedisDB_De = SinfoDir & "\AtData\Hot.mdb"
@@ -87,10 +91,6 @@ Partial Public Class mainF
         End If
 
         Cursor.Current = Cursors.WaitCursor
-
-        If My.Computer.FileSystem.DirectoryExists(SinfoDir & "\AtData") = False Then
-            My.Computer.FileSystem.CreateDirectory(SinfoDir & "\AtData")
-        End If
 
         ' On first run the defaults are written and then read back, so values go through the same
         ' ReadIni path as on a normal start.

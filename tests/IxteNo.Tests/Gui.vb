@@ -87,6 +87,11 @@ Public Module Gui
                fresh = True
                If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
                Messages.Clear()
+               '単位・効能のコードファイルはプログラム（ここではテストホスト）の横から読まれる
+               Directory.CreateDirectory(Path.Combine(Application.StartupPath, "AtCode"))
+               For Each c In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AtCode"))
+                   File.Copy(c, Path.Combine(Application.StartupPath, "AtCode", Path.GetFileName(c)), True)
+               Next
                f = IxteNo.My.MyProject.Forms.mainF
                f.Show()
                Application.DoEvents()

@@ -12,6 +12,6 @@ Public Class StartTests
                Assert.Contains(items, Function(s) s.Contains("調剤"))
                Assert.Contains(items, Function(s) s.Contains("廃棄"))
            End Sub)
-        Assert.Empty(Messages)
+        Assert.EndsWith("Stock.mdbStock データーベースを作成しました。", Assert.Single(Messages))
     End Sub
 End Class
