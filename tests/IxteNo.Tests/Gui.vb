@@ -99,4 +99,19 @@ Public Module Gui
         Return f
     End Function
     Private fresh As Boolean
+
+    ''' <summary>データフォルダの AtData にあるデータベース（Stock.mdb など）を SQLite で直に読む。? は args の順。</summary>
+    Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray args() As Object) As DataTable
+        Using con As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(DataDir, "AtData", db))
+            con.Open()
+            Dim cmd = con.CreateCommand()
+            cmd.CommandText = sql
+            For Each a In args
+                cmd.Parameters.Add(New Mono.Data.Sqlite.SqliteParameter With {.Value = a})
+            Next
+            Dim t As New DataTable
+            t.Load(cmd.ExecuteReader())
+            Return t
+        End Using
+    End Function
 End Module

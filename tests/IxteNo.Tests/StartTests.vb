@@ -12,6 +12,8 @@ Public Class StartTests
                Assert.Contains(items, Function(s) s.Contains("調剤"))
                Assert.Contains(items, Function(s) s.Contains("廃棄"))
            End Sub)
+        Assert.Equal({"調剤", "廃棄"}, Rows("Stock.mdb", "SELECT OT_name FROM others ORDER BY OT_ID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Assert.Equal({"調剤", "廃棄"}, Rows("Stock.mdb", "SELECT OT_name FROM others ORDER BY OT_ID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
         Assert.EndsWith("Stock.mdbStock データーベースを作成しました。", Assert.Single(Messages))
     End Sub
 End Class
