@@ -306,7 +306,7 @@ Module FunctionB
                 End If
             End If
 			Reader = cmd.ExecuteReader
-			If Reader.FieldCount > 0 Then
+			If Reader.HasRows Then
 				' When several rows share the postal code, the last row read wins.
 				Do While Reader.Read
                     Ssyuturyoku = CStr(Reader.Item("ken")) & CStr(Reader.Item("si")) & CStr(Reader.Item("tyou"))

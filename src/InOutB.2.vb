@@ -506,10 +506,10 @@ Partial Module InOutB
             '重複
             If objF.Name = "otherF" Then
                 MsgBox("同名の相手先がすでに登録されています。_等の後ろに区別できる文字を入れてください。")
-                otherF.otherNameT.Text = otherF.otherNameT.Text & "_"
-                If otherF.otherNameT.Enabled Then
-                    otherF.otherNameT.SelectionStart = Len(otherF.otherNameT.Text)
-                    otherF.otherNameT.Focus()
+                otherF.FormInstance.otherNameT.Text = otherF.FormInstance.otherNameT.Text & "_"
+                If otherF.FormInstance.otherNameT.Enabled Then
+                    otherF.FormInstance.otherNameT.SelectionStart = Len(otherF.FormInstance.otherNameT.Text)
+                    otherF.FormInstance.otherNameT.Focus()
                 End If
             End If
 
@@ -632,8 +632,8 @@ Partial Module InOutB
                     If IsNothing(objF) Then
                         '一括登録時
                     Else
-                        If packingF.packCodeT.Enabled Then
-                            packingF.packCodeT.Focus()
+                        If objF.packCodeT.Enabled Then
+                            objF.packCodeT.Focus()
                         End If
                     End If
                 End If
