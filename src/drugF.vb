@@ -866,7 +866,7 @@ L0:
                     masterCO.Focus()
                 Else
                     If masterCO.Items.Count = 1 Then
-                        masterCO.Text = CStr(masterCO.Items.IndexOf(0))
+                        masterCO.Text = masterCO.Items(0).ToString
                     Else
                         If masterCO.Items.Count > 1 Then
                             Call SendMessage(masterCO.Handle.ToInt32, 335, 1, 0)
