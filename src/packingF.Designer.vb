@@ -88,7 +88,7 @@ Partial Class packingF
         Me.cancelB.Name = "cancelB"
         Me.cancelB.Size = New System.Drawing.Size(90, 24)
         Me.cancelB.TabIndex = 42
-        Me.cancelB.Text = "取消(F5)"
+        Me.cancelB.Text = "取消(F6)"
         '
         'okB
         '
@@ -98,7 +98,7 @@ Partial Class packingF
         Me.okB.Name = "okB"
         Me.okB.Size = New System.Drawing.Size(90, 24)
         Me.okB.TabIndex = 41
-        Me.okB.Text = "ＯＫ(F4)"
+        Me.okB.Text = "ＯＫ(F5)"
         '
         'deleteB
         '
@@ -108,7 +108,7 @@ Partial Class packingF
         Me.deleteB.Name = "deleteB"
         Me.deleteB.Size = New System.Drawing.Size(90, 24)
         Me.deleteB.TabIndex = 40
-        Me.deleteB.Text = "削除(F3)"
+        Me.deleteB.Text = "削除(F4)"
         '
         'updateB
         '
@@ -118,7 +118,7 @@ Partial Class packingF
         Me.updateB.Name = "updateB"
         Me.updateB.Size = New System.Drawing.Size(90, 24)
         Me.updateB.TabIndex = 39
-        Me.updateB.Text = "修正(F2)"
+        Me.updateB.Text = "修正(F3)"
         '
         'addOriginalB
         '

@@ -1137,7 +1137,7 @@ pa_ok_error:
     ''' </summary>
     Private Sub aa_HotPackText(ByRef st_hptCON As OleDb.OleDbConnection)
 
-        packDrugT.Text = InvDrugFunc(st_hptCON, Shot_drug_code1, 3, 2)
+        packDrugT.Text = InvDrugFunc(st_hptCON, Shot_drug_code1, 3, 1)
         packCodeT.Text = Shot_jan
         packComT.Text = Shot_sale_com
         packKeitaiT.Text = Shot_pack_shape
