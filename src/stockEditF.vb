@@ -176,7 +176,7 @@ Public Class stockEditF
         progressF.indicateP.Left = -progressF.baseP.Width           'progressFの経過表示ラベルを初期位置へ
         progressF.memoL.Text = "しばらくお待ちください。"
         '
-        yrConnection = MainB.OpenNewStockCON()
+        yrCommand.Connection = MainB.OpenNewStockCON()
         docRW = stockDGV.RowCount                                   '行数
         ' One SUM query per row is why Load asks before running this check.
         For lngRW = 0 To stockDGV.RowCount - 1
@@ -210,7 +210,7 @@ Public Class stockEditF
             ' the loop.
             Application.DoEvents()
         Next
-        MainB.CloseNewStockCON(yrConnection)
+        MainB.CloseNewStockCON(yrCommand.Connection)
         '
         If FormLoad("progressF") = True Then                        'プログレスフォームを閉じる
             progressF.Close()
