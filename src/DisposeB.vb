@@ -325,7 +325,7 @@ Module DisposeB
         For Ix = 0 To Irow_suu - 1
             Inumber = Val(Sdispose(21, Ix - Dstrrow_No))
             If Inumber <= 0 Then    'この行が出納となりデータがない場合
-                Call RowDelDisp(Ix - Dstrrow_No + 1)
+                Call RowDelDisp(Ix - Dstrrow_No)
                 Dstrrow_No += 1     '一行削除
             End If
         Next Ix

@@ -180,6 +180,7 @@ Partial Module InOutB
         Dim rsSR As OleDb.OleDbDataReader
         Dim Ctrans As OleDb.OleDbTransaction
         Dim Lstock_sum As Long
+        Dim Supd As New List(Of String)     '注文明細の更新（読取後にまとめて実行）
 
         Ctrans = Nothing
         Lstock_sum = 0
@@ -344,7 +345,7 @@ Partial Module InOutB
 
                         If Knum_max < 0 Then
                             Crecord.CommandText = _
-                            "UPDATE orderDrs SET ORD_recerve='" & Format(CDbl(ValCheck(rsSR("ORD_recerve"))) - Val(Sdispose(21, Srl)), "") & "'" _
+                            "UPDATE orderDrs SET ORD_recerve='" & Format(-Knum_max, "") & "'" _
                             & " WHERE ORD_ID=" & Format(rsSR("ORD_ID"), "")
                         Else
                             Crecord.CommandText = _
@@ -356,7 +357,7 @@ Partial Module InOutB
 
                         If Knum_max < 0 Then
                             Crecord.CommandText = _
-                            "UPDATE orderDrs SET ORD_recerve='" & Format(CDec(Val(rsSR("ORD_number"))) - CDec(Val(Sdispose(21, Srl))), "") & "'" _
+                            "UPDATE orderDrs SET ORD_recerve='" & Format(-Knum_max, "") & "'" _
                             & " WHERE ORD_ID=" & Format(rsSR("ORD_ID"), "")
                         Else
                             Crecord.CommandText = _
@@ -365,13 +366,18 @@ Partial Module InOutB
                         End If
                     End If
 
+                    Supd.Add(Crecord.CommandText)
                     ' Reading stops once the delivered quantity is used up.
                     If Knum_max <= 0 Then Exit While
                 End While
                 ' OleDb allows one open reader per connection, so it must be closed before
                 ' ExecuteNonQuery.
                 If rsSR.IsClosed = False Then rsSR.Close()
-                Irecord = Crecord.ExecuteNonQuery()
+                For Each Supd_sql As String In Supd
+                    Crecord.CommandText = Supd_sql
+                    Irecord = Crecord.ExecuteNonQuery()
+                Next
+                Supd.Clear()
             Next
 
             ' Payment is booked only in sales mode. Method 1 and method 2 book differently, and
