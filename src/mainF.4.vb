@@ -361,9 +361,7 @@ Partial Public Class mainF
 
 
                         Case 4
-                            ' Val still reads this as 4 even though it uses "=" where the others
-                            ' use "-".
-                            mainDiviCO.Text = "4=廃棄"
+                            mainDiviCO.Text = "4-廃棄"
                             taxCB.Checked = False
                             ' SHdivi is only ever assigned here. Once set it stays 4 and is passed
                             ' to OrderData1InOut in receive mode.

@@ -155,7 +155,7 @@ Partial Public Class mainF
                         ' The requested amount is quantity times the factor SeekStrRight reads
                         ' from mainPackCO.Text: 3 × 10 = 30, refused when END_gross is 25. Every
                         ' matching row is tested, and each excess shows its own message.
-                        If CShort(Val(mainNumberT.Text)) * Val(SeekStrRight(mainPackCO.Text, "|", 4)) > CSng(eConR.Item("END_gross")) Then
+                        If Val(mainNumberT.Text) * Val(SeekStrRight(mainPackCO.Text, "|", 4)) > CSng(eConR.Item("END_gross")) Then
                             MsgBox("数量が在庫量を超えています。")
                             i5 = True
                         End If
@@ -170,7 +170,7 @@ Partial Public Class mainF
                         CloseNewStockCON(StockCON)
                         Exit Sub
                     End If
-                ElseIf CShort(Val(mainNumberT.Text)) > InOutB.DEst_num Then
+                ElseIf Val(mainNumberT.Text) > InOutB.DEst_num Then
                     MsgBox("数量が在庫量を超えています。")
                     mainNumberT.Focus()
                     CloseNewStockCON(StockCON)
