@@ -156,7 +156,7 @@ Partial Module InOutB
         Return Iresult
     End Function
 
-    Public Sub OutAddInOut(ByRef st_oaioCON As OleDbConnection)
+    Public Function OutAddInOut(ByRef st_oaioCON As OleDbConnection) As Boolean
 
         Dim comOA As New OleDbCommand()
         Dim Itmp As Integer
@@ -241,6 +241,7 @@ Partial Module InOutB
             End If
 
             trnOA.Commit()
+            OutAddInOut = True
 
         Catch ex As Exception
             ' ロールバック   
@@ -254,6 +255,6 @@ Partial Module InOutB
                 comOA.Dispose()
             End If
         End Try
-    End Sub
+    End Function
 
 End Module

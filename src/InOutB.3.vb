@@ -639,8 +639,8 @@ Partial Module InOutB
     End Function
 
     '注文時
-    Public Sub OrderAddInOut(ByRef st_oaioCON As OleDb.OleDbConnection _
-                        )
+    Public Function OrderAddInOut(ByRef st_oaioCON As OleDb.OleDbConnection _
+                        ) As Boolean
 
         Dim oleCmd As New OleDbCommand  '動作クエリー
         Dim oleTRAN As OleDb.OleDbTransaction = Nothing
@@ -758,6 +758,7 @@ Partial Module InOutB
             Next
 
             oleTRAN.Commit()
+            OrderAddInOut = True
 
         Catch ex As Exception
 
@@ -768,7 +769,7 @@ Partial Module InOutB
 
             MessageBox.Show(ex.Message)
 
-            Exit Sub
+            Exit Function
         Finally
             '開放
             If Not oleCmd Is Nothing Then
@@ -776,7 +777,7 @@ Partial Module InOutB
             End If
 
         End Try
-    End Sub
+    End Function
 
 
 End Module

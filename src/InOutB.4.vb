@@ -172,7 +172,7 @@ Partial Module InOutB
     ''' Saves one enters header plus one enterDrs row per Sdispose column 0..IdispArray inside a
     ''' single transaction. Any exception rolls all of it back and is shown, not rethrown.
     ''' </summary>
-    Public Sub EnterAddInOut(ByRef st_eaioCON As OleDb.OleDbConnection)
+    Public Function EnterAddInOut(ByRef st_eaioCON As OleDb.OleDbConnection) As Boolean
         Dim Srl, Irecord As Integer
         Dim Lmax_id As Long
         Dim Knum_max As Decimal
@@ -392,16 +392,17 @@ Partial Module InOutB
             End If
 
             Ctrans.Commit()
+            EnterAddInOut = True
 
         Catch Sms As System.Exception
             ' Connection becomes Nothing once the transaction has been committed or rolled back,
             ' so rollback is tried only while it is still open.
             If Ctrans.Connection IsNot Nothing Then Ctrans.Rollback()
-            ' The caller gets no result or exception, only this message.
+            ' The caller gets False and this message, not the exception.
             MessageBox.Show(Sms.Message)
         Finally
             If Crecord IsNot Nothing Then Crecord.Dispose()
         End Try
-    End Sub
+    End Function
 
 End Module

@@ -452,10 +452,8 @@ ERR_HANDLER:
                     IdispSum = IdispSum + CInt(Val(Sdispose(22, lop)))
                 Next
             End If
-            ' A total of 0 leaves the label showing its previous text.
-            If IdispSum > 0 Then
-                mainSumL.Text = Format(IdispSum, "###,###,###")
-            End If
+            ' A total of 0 shows an empty label.
+            mainSumL.Text = Format(IdispSum, "###,###,###")
         End If
     End Sub
 End Class

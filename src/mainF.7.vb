@@ -373,23 +373,25 @@ Partial Public Class mainF
         Dimput = CDate(Format(CDate(mainDateT.Text), "yyyy/MM/dd") & Format(Now, " HH:mm:ss"))
         '入力終了
         Dim InOutCON As New OleDbConnection
+        Dim Bsave As Boolean = False
         InOutCON = OpenNewStockCON()
         ' Each mode redraws the grid with layout 2 before saving through its matching Add routine.
         ' Mode 0 saves nothing but still opens and closes the connection.
         If SHmode = 1 Then
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
-            OrderAddInOut(InOutCON)
+            Bsave = OrderAddInOut(InOutCON)
         ElseIf SHmode = 2 Then '院内入庫
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
-            EnterAddInOut(InOutCON)
+            Bsave = EnterAddInOut(InOutCON)
 
         ElseIf SHmode = 3 Then '出庫の場合
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
-            OutAddInOut(InOutCON)
+            Bsave = OutAddInOut(InOutCON)
         End If
         CloseNewStockCON(InOutCON)
 
-        aa_EnabledButtom(5)
+        '保存できなかった時は入力中のまま（明細を直して再保存できる）
+        If Bsave Then aa_EnabledButtom(5)
     End Sub
 
     Private Sub mainRegulaT_Enter(sender As Object, e As System.EventArgs) Handles mainRegulaT.Enter
