@@ -94,11 +94,8 @@ Partial Module IndicateB
                     ' so a single parameter is added later, and only when this slot is filled.
                     PGsqlwhere(3) = " instr(DR_ID,?)>0"
                 Else
-                    ' For a prefix match, the compared length follows the search text. For
-                    ' example, Sdata "AB" gives left$(DR_ID,2)=? with "AB" bound.
-                    ICWhere = Len(Sdata)
-                    PGsqlwhere(3) = " left$(DR_ID," & _
-                            CStr(ICWhere) & ")=?"
+                    '薬品コード（DR_ID）は一致で検索（先頭一致では 1 が 10～19 にも当たる）
+                    PGsqlwhere(3) = " DR_ID=?"
                 End If
             Case 4
                 If Bflug4 Then
