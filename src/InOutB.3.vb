@@ -695,14 +695,15 @@ Partial Module InOutB
                     , mainF.FormInstance.adoptCB.Checked _
                     , 0 _
                     , False) Then
-                        ' A failed drug add only shows a message. The loop goes on and still takes
-                        ' the highest DR_ID for this line.
+                        ' A failed drug add only shows a message. The loop goes on and takes the
+                        ' drug already stored under the same name for this line.
                         MsgBox(Sdispose(2, i) & "の追加に失敗しました。")
                     End If
 
                     ' The new drug ID is written back into column 1 before the package step,
                     ' because PackAddInOut and the order line both read it there.
-                    oleCmd.CommandText = "SELECT MAX(DR_ID) AS max_ID FROM drugs"
+                    oleCmd.CommandText = "SELECT DR_ID AS max_ID FROM drugs WHERE DR_name=?"
+                    oleCmd.Parameters.AddWithValue("@name", Sdispose(2, i))
                     yoleReader = oleCmd.ExecuteReader
                     While yoleReader.Read = True
                         Sdispose(1, i) = yoleReader("max_ID")
@@ -710,6 +711,7 @@ Partial Module InOutB
                     If yoleReader.IsClosed = False Then
                         yoleReader.Close()
                     End If
+                    oleCmd.Parameters.Clear()
                 Else
                     '処理の必要なし
                 End If
@@ -732,7 +734,8 @@ Partial Module InOutB
 
                     ' The new package ID is written back into column 11, which the order line uses
                     ' as ORD_pa_ID.
-                    oleCmd.CommandText = "SELECT MAX(PA_ID) AS max_ID FROM packings"
+                    oleCmd.CommandText = "SELECT PA_ID AS max_ID FROM packings WHERE PA_jan=?"
+                    oleCmd.Parameters.AddWithValue("@jan", Sdispose(12, i))
                     yoleReader = oleCmd.ExecuteReader
                     While yoleReader.Read = True
                         Sdispose(11, i) = yoleReader("max_ID")
@@ -740,6 +743,7 @@ Partial Module InOutB
                     If yoleReader.IsClosed = False Then
                         yoleReader.Close()
                     End If
+                    oleCmd.Parameters.Clear()
                 Else
                     '処理の必要なし
                 End If

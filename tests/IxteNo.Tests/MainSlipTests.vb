@@ -367,4 +367,38 @@ Public Class MainSlipTests
                Assert.Equal("K1", f.mainLotT.Text)
            End Sub)
     End Sub
+
+    ''' <summary>発注に基本医薬品マスタの新しい医薬品を二度：二度目は登録済みの同じ医薬品・パッケージに付く（最後に登録したものではない）。</summary>
+    <Fact>
+    Public Sub OrderTakesNewMasterDrugOnce()
+        Dim f = FreshMain()
+        Seed()
+        Ui(Sub()
+               MainB.MAKE_RESE_DB(InitialB.SreseDB_De)
+               MainB.MAKE_HOT_DB(InitialB.SmedisDB_De)
+               Dim rc = MainB.OpenNewReseCON(), mc = MainB.OpenNewMedisCON()
+               For Each d In {New String() {"610443001", "アムロジン錠５ｍｇ", "ｱﾑﾛｼﾞﾝ", "4987000000011"}, New String() {"612320001", "ガスター錠１０ｍｇ", "ｶﾞｽﾀｰ", "4987000000028"}}
+                   Dim r = Enumerable.Repeat("", 34).ToArray(), h = Enumerable.Repeat("", 25).ToArray()
+                   r(2) = d(0) : r(4) = d(1) : r(6) = d(2) : r(7) = "016" : r(11) = "15.2"
+                   InOutB.ReseAddInOut(rc, r)
+                   h(0) = d(0) : h(5) = d(3) : h(8) = d(0) : h(10) = d(1) : h(11) = d(1) : h(12) = d(1) : h(14) = "PTP" : h(15) = "10" : h(17) = "100"
+                   InOutB.HotAddInOut(mc, h)
+               Next
+               MainB.CloseNewReseCON(rc)
+               MainB.CloseNewMedisCON(mc)
+               f.orderB.PerformClick()
+               f.startB.PerformClick()
+               Answers.Enqueue("No")
+               Partner(f, "卸A")
+               For Each n In {"アムロジン", "ガスター", "アムロジン"}
+                   Answers.Enqueue("Yes")
+                   Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, n)
+                   Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
+               Next
+               f.syuryouB.PerformClick()
+           End Sub)
+        Assert.Contains("アムロジン錠5mgの追加に失敗しました。", Messages)
+        Assert.Equal("3,アムロジン錠5mg,3,4987000000011;4,ガスター錠10mg,4,4987000000028", Q("SELECT DR_ID,DR_name,PA_ID,PA_jan FROM drugs,packings WHERE PA_dr_ID=DR_ID AND DR_ID>2"))
+        Assert.Equal("3,3;4,4;3,3", Q("SELECT ORD_dr_ID,ORD_pa_ID FROM orderDrs"))
+    End Sub
 End Class
