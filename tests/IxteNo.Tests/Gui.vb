@@ -87,6 +87,11 @@ Public Module Gui
                fresh = True
                If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
                Messages.Clear()
+               '単位・効能のコードファイルはプログラム（ここではテストホスト）の横から読まれる
+               Directory.CreateDirectory(Path.Combine(Application.StartupPath, "AtCode"))
+               For Each c In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AtCode"))
+                   File.Copy(c, Path.Combine(Application.StartupPath, "AtCode", Path.GetFileName(c)), True)
+               Next
                f = IxteNo.My.MyProject.Forms.mainF
                f.Show()
                Application.DoEvents()
@@ -94,4 +99,19 @@ Public Module Gui
         Return f
     End Function
     Private fresh As Boolean
+
+    ''' <summary>データフォルダの AtData にあるデータベース（Stock.mdb など）を SQLite で直に読む。? は args の順。</summary>
+    Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray args() As Object) As DataTable
+        Using con As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(DataDir, "AtData", db))
+            con.Open()
+            Dim cmd = con.CreateCommand()
+            cmd.CommandText = sql
+            For Each a In args
+                cmd.Parameters.Add(New Mono.Data.Sqlite.SqliteParameter With {.Value = a})
+            Next
+            Dim t As New DataTable
+            t.Load(cmd.ExecuteReader())
+            Return t
+        End Using
+    End Function
 End Module
