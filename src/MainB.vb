@@ -682,6 +682,40 @@ Module MainB
 
     End Sub
 
+    '基本医薬品マスタファイル（Shift_JIS）の読込
+    '前のデータを削除し、各行の項目を囲む " を取り除いてカンマで分け、AddInOut に渡す
+    Public Sub ReadMasterMain(ByVal Sfile As String, ByVal Stable As String, ByVal objCON As OleDbConnection,
+                              ByVal AddInOut As Func(Of OleDbConnection, String(), Boolean))
+        Dim Sline() As String
+        Dim Iline As Integer
+        Dim Icount As Integer = 0
+        Dim objCMD As OleDbCommand
+
+        Sline = IO.File.ReadAllLines(Sfile, System.Text.Encoding.GetEncoding("shift_jis"))
+
+        If FormLoad("progressF") = False Then progressF.Show()      'プログレスフォームを開く
+        progressF.indicateP.Left = -progressF.baseP.Width
+        progressF.memoL.Text = "データ読み込み中、しばらくお待ちください。"
+
+        objCMD = New OleDbCommand("DELETE FROM " & Stable, objCON)
+        objCMD.ExecuteNonQuery()
+        objCMD.Dispose()
+
+        For Iline = 0 To UBound(Sline)
+            Try
+                If AddInOut(objCON, Split(Replace(Sline(Iline), """", ""), ",")) Then Icount += 1
+            Catch ex As Exception
+                '項目の足りない行、重複する行は読み飛ばす
+            End Try
+            progressF.indicateP.Left = -progressF.baseP.Width + progressF.baseP.Width * (Iline + 1) / (UBound(Sline) + 1)
+            Application.DoEvents()
+        Next
+
+        If FormLoad("progressF") = True Then progressF.Close()      'プログレスフォームを閉じる
+
+        MsgBox(Icount & " 件の医薬品を読み込みました。（全 " & UBound(Sline) + 1 & " 行）")
+    End Sub
+
     ''' <summary>
     ''' Copies Ini.dat, sql.dat and Stock.mdb from Sfolder into SinfoDir\AtData, each only if it
     ''' exists in Sfolder. AllDialogs shows progress and asks before overwriting. Because of
