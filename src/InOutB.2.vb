@@ -453,15 +453,15 @@ Partial Module InOutB
         'コマンドセット
 
         If IsNumeric(Left(Sdata(10), 1)) Then
-            Sdata(10) = ChrCnd(KanaChoice(Sdata(6)))
+            Sdata(10) = ChrCnd(KanaChoice(Sdata(10)))
         End If
 
         If IsNumeric(Left(Sdata(11), 1)) Then
-            Sdata(11) = ChrCnd(KanaChoice(Sdata(6)))
+            Sdata(11) = ChrCnd(KanaChoice(Sdata(11)))
         End If
 
         If IsNumeric(Left(Sdata(12), 1)) Then
-            Sdata(12) = ChrCnd(KanaChoice(Sdata(6)))
+            Sdata(12) = ChrCnd(KanaChoice(Sdata(12)))
         End If
 
         YcmdHA11.Connection = me_haioCON

@@ -674,7 +674,7 @@ Module MainB
                 ole_Tbl = Nothing
             End If
 
-            MsgBox(InitialB.SreseDB_De & " データーベースを作成しました。")
+            MsgBox(InitialB.SmedisDB_De & " データーベースを作成しました。")
 
         Catch ex As Exception
 
