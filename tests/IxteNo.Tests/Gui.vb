@@ -69,7 +69,7 @@ Public Module Gui
 
     ''' <summary>
     ''' 開いている画面を閉じ、データフォルダを空にして mainF（プログラムが起動する既定のインスタンス）を開く。
-    ''' 初回はそれまでのデータフォルダを ixteno.bak-日時 に退避する。
+    ''' テストの作ったフォルダでなければ（印の ixteno.test がなければ）、それまでのデータフォルダを ixteno.bak-日時 に退避する。
     ''' </summary>
     Public Function FreshMain() As mainF
         Dim f As mainF = Nothing
@@ -83,8 +83,8 @@ Public Module Gui
                For Each c In {MainB.stockConnect, MainB.medisConnect, MainB.reseConnect}
                    c.Close()
                Next
-               If Not fresh AndAlso Directory.Exists(DataDir) Then Directory.Move(DataDir, DataDir & ".bak-" & Format(Now, "yyyyMMddHHmmss"))
-               fresh = True
+               If Directory.Exists(DataDir) AndAlso Not File.Exists(DataDir & ".test") Then Directory.Move(DataDir, DataDir & ".bak-" & Format(Now, "yyyyMMddHHmmss"))
+               File.WriteAllText(DataDir & ".test", "")
                If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
                Messages.Clear()
                '単位・効能のコードファイルはプログラム（ここではテストホスト）の横から読まれる
@@ -98,11 +98,9 @@ Public Module Gui
            End Sub)
         Return f
     End Function
-    Private fresh As Boolean
-
     ''' <summary>データフォルダの AtData にあるデータベース（Stock.mdb など）を SQLite で直に読む。? は args の順。</summary>
     Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray args() As Object) As DataTable
-        Using con As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(DataDir, "AtData", db))
+        Using con As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(DataDir, "AtData", db) & ";Journal Mode=WAL")
             con.Open()
             Dim cmd = con.CreateCommand()
             cmd.CommandText = sql
