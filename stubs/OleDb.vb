@@ -12,7 +12,6 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Public ConnectionString As String
         Friend Sqlite As SqliteConnection
-        Friend ReadOnly Readers As New List(Of SqliteDataReader)
 
         Shared Sub New()
             JetSql.Register()
@@ -57,10 +56,7 @@ Namespace Global.System.Data.OleDb
             Sqlite = con
         End Sub
 
-        ' OLE DB と同じく、閉じる時に開いたままのリーダーも閉じる（残ると SQLite のファイルが開いたままになる）
         Public Sub Close()
-            Readers.ForEach(Sub(r) r.Close())
-            Readers.Clear()
             If Sqlite IsNot Nothing Then
                 Sqlite.Dispose()
                 Sqlite = Nothing
@@ -157,8 +153,6 @@ Namespace Global.System.Data.OleDb
         Public Function ExecuteReader() As OleDbDataReader
             Dim cmd As SqliteCommand = Build()
             Dim reader As New OleDbDataReader(cmd.ExecuteReader())
-            Connection.Readers.RemoveAll(Function(r) r.IsClosed)
-            Connection.Readers.Add(reader.Reader)
             cmd.Dispose()
             Return reader
         End Function
@@ -168,7 +162,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbDataReader
-        Friend ReadOnly Reader As SqliteDataReader
+        Private ReadOnly Reader As SqliteDataReader
 
         Friend Sub New(ByVal reader As SqliteDataReader)
             Me.Reader = reader
