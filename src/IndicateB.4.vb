@@ -94,8 +94,11 @@ Partial Module IndicateB
                     ' so a single parameter is added later, and only when this slot is filled.
                     PGsqlwhere(3) = " instr(DR_ID,?)>0"
                 Else
-                    '薬品コード（DR_ID）は一致で検索（先頭一致では 1 が 10～19 にも当たる）
-                    PGsqlwhere(3) = " DR_ID=?"
+                    ' The compared length follows the search text, and DR_ID must have that same
+                    ' length, so Sdata "12" finds DR_ID 12 only, not 120 to 129.
+                    ICWhere = Len(Sdata)
+                    PGsqlwhere(3) = " left$(DR_ID," & _
+                            CStr(ICWhere) & ")=? AND len(DR_ID)=" & CStr(ICWhere)
                 End If
             Case 4
                 If Bflug4 Then
