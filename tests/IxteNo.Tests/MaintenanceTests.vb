@@ -12,7 +12,9 @@ Public Class MaintenanceTests
             Ui(Sub() If Application.OpenForms.Count = 2 Then f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible))
             If f IsNot Nothing Then Return f
         Next
-        Throw New Exception(GetType(T).Name & " が開かない")
+        Dim names = ""
+        Ui(Sub() names = String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
+        Throw New Exception(GetType(T).Name & " が開かない " & names)
     End Function
 
     ' 部品のイベントをプログラムのつなぎ（Handles）どおりに起こす
@@ -41,9 +43,9 @@ Public Class MaintenanceTests
         Return If(t.Rows.Count = 0, Nothing, t.Rows(0)(0))
     End Function
 
-    ' 出たメッセージ（データベースを作った知らせを除く）が expected だけであること
+    ' 出たメッセージ（Stock.mdb を作った知らせの後）が expected だけであること
     Private Shared Sub Shown(ParamArray expected() As String)
-        Assert.Equal(expected, Messages.Where(Function(s) Not s.EndsWith("データーベースを作成しました。")))
+        Assert.Equal(expected, Messages.Skip(1))
     End Sub
 
     ' 住所データベース（InvAddYubinFunc が読む adds 表）を作る
@@ -56,25 +58,30 @@ Public Class MaintenanceTests
         End Using
     End Sub
 
-
-    ' 厚労省医薬品マスタ（Rese.mdb）と MEDIS HOT マスタ（Hot.mdb）を、マスタ画面と同じ作成・取込みの関数で作る
+    ' 厚労省医薬品マスタ（Rese.mdb）と MEDIS HOT マスタ（Hot.mdb）を、基本医薬品マスタメンテナンスの画面でファイルから読み込む
     Private Shared Sub MakeMasters()
+        Dim h = ",1234567,01,01,01,{0},2329021F1020,2329021F1020,620000001,,ムコスタ錠100mg,ムコスタ錠100mg,ムコスタ錠100mg,100mg1錠,{1},1,錠,{2},錠,内,大塚製薬,大塚製薬,1,20240101"
+        Dim r As BasisReseF = Nothing, d As BasisMedisF = Nothing
         Ui(Sub()
-               MainB.MAKE_RESE_DB(InitialB.SreseDB_De)
-               Dim con = MainB.OpenNewReseCON()
-               Dim r(33) As String
-               For i = 0 To 33 : r(i) = "0" : Next
-               r(2) = "620000001" : r(4) = "ムコスタ錠１００ｍｇ" : r(6) = "ﾑｺｽﾀｼﾞｮｳ" : r(7) = "016" : r(11) = "10.1"
-               r(16) = "1" : r(27) = "1" : r(31) = "2329021F1020" : r(33) = ""
-               InOutB.ReseAddInOut(con, r)
-               MainB.CloseNewReseCON(con)
-               MainB.MAKE_HOT_DB(InitialB.SmedisDB_De)
-               con = MainB.OpenNewMedisCON()
-               For Each h In {"1234567010101,4987123000017,PTP,100", "1234567010201,4987123000024,バラ,1000"}
-                   Dim a = h.Split(","c)
-                   InOutB.HotAddInOut(con, {a(0), "1234567", "01", "01", "01", a(1), "2329021F1020", "2329021F1020", "620000001", "", "ムコスタ錠100mg", "ムコスタ錠100mg", "ムコスタ錠100mg", "100mg1錠", a(2), "1", "錠", a(3), "錠", "内", "大塚", "大塚製薬", "1", "20240101"})
-               Next
-               MainB.CloseNewMedisCON(con)
+               r = New BasisReseF : r.Show()
+               d = New BasisMedisF : d.Show()
+           End Sub)
+        ReadMaster(r.readB, r.owariB, "0,Y,620000001,9,ムコスタ錠１００ｍｇ,9,ﾑｺｽﾀｼﾞｮｳ,016,1,錠,1,10.10,0,0,0,0,1,0,0,0,0,0,0,0,10.10,0,0,1,,20240401,99999999,2329021F1020,1,,ムコスタ錠１００ｍｇ")
+        ReadMaster(d.readB, d.owariB, "1234567010101" & String.Format(h, "4987123000017", "PTP", "100"), "1234567010201" & String.Format(h, "4987123000024", "バラ", "1000"))
+        Ui(Sub() Messages.Clear())
+    End Sub
+
+    ' ファイル選択画面でファイルを選んで読み込み、画面を閉じる
+    Private Shared Sub ReadMaster(ByVal readB As Button, ByVal owariB As Button, ParamArray lines() As String)
+        Dim file = Path.Combine(DataDir, "master.csv")
+        IO.File.WriteAllLines(file, lines, Text.Encoding.GetEncoding("shift_jis"))
+        Dialog = Sub(d)
+                     d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                     d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                 End Sub
+        Ui(Sub()
+               readB.PerformClick()
+               owariB.PerformClick()
            End Sub)
     End Sub
 
@@ -86,13 +93,8 @@ Public Class MaintenanceTests
 
     ' 在庫データベースに医薬品を登録する
     Private Shared Sub AddDrug(ByVal Sname As String, ByVal Skana As String, ByVal Scode As String, Optional ByVal Sstandard As String = "")
-        Ui(Sub()
-               Dim con = MainB.OpenNewStockCON()
-               Dim cmd = Activator.CreateInstance(GetType(MainB).Assembly.GetType("System.Data.OleDb.OleDbCommand"))
-               cmd.Connection = con
-               InOutB.DrugAddInOut(con, Nothing, cmd, Sname, Skana, Scode, "016", 10.0F, "", "00000000000001", "2024/01/05", Sstandard, True, 0, True)
-               MainB.CloseNewStockCON(con)
-           End Sub)
+        Exec(String.Format("INSERT INTO drugs (DR_name,DR_furigana,DR_resecode,DR_unit,DR_yakka,DR_keikaDate,DR_data,DR_registration,DR_standard,DR_adopt,DR_flug) " &
+                           "VALUES ('{0}','{1}','{2}','016',10,'','00000000000001','2024/01/05','{3}',1,0)", Sname, Skana, Scode, Sstandard))
     End Sub
 
     ' 在庫データベースに SQL をプログラムの接続で流す
