@@ -541,7 +541,7 @@ Partial Module IndicateB
                     End If
 
                     ObjDGV(0, NUM).Value = NUM + 1
-                    ObjDGV(1, NUM).Value = Format(yrTAB.Rows(DR)("fDate"), "yyyy/MM/dd hh:mm")
+                    ObjDGV(1, NUM).Value = Format(yrTAB.Rows(DR)("fDate"), "yyyy/MM/dd HH:mm")
                     ObjDGV(2, NUM).Value = InvDiviFunc(yrTAB.Rows(DR)("fDivision"), RD)
                     ObjDGV(3, NUM).Value = yrTAB.Rows(DR)("fName")
                     ObjDGV(4, NUM).Value = InvStateFunc(yrTAB.Rows(DR)("fState"))

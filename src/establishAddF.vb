@@ -185,7 +185,7 @@ Public Class establishAddF
 
     End Sub
 
-    Private Sub connectFileT_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub connectFileT_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles connectFileT.DoubleClick
         Dim w As New OpenFileDialog
         w.InitialDirectory = "c:\"
         w.Filter = "すべてのファイル (*.*)|*.*"
@@ -193,7 +193,7 @@ Public Class establishAddF
         connectFileT.Text = w.FileName
     End Sub
 
-    Private Sub connectFileT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub connectFileT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles connectFileT.LostFocus
         ' This stores the trimmed name immediately, before the form closes, so GetOneFileName and
         ' the analysis use the new value.
         SconnectName = Trim(connectFileT.Text)
@@ -242,7 +242,7 @@ Public Class establishAddF
     End Sub
 
 
-    Private Sub analysisB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub analysisB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles analysisB.Click
 
 
         Dim wI, wKai As Integer
@@ -573,13 +573,13 @@ Public Class establishAddF
     End Sub
 
 
-    Private Sub fileOutT_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub fileOutT_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles fileOutT.DoubleClick
         Dim dlg As New FolderBrowserDialog
         dlg.ShowDialog()
         fileOutT.Text = dlg.SelectedPath
     End Sub
 
-    Private Sub fileOutT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub fileOutT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles fileOutT.LostFocus
         ' A trailing backslash clears the box. The global keeps its earlier value until the form
         ' closes, and is then overwritten with the blank box.
         If Microsoft.VisualBasic.Right(Trim(fileOutT.Text), 1) = "\" Then

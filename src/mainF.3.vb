@@ -105,6 +105,8 @@ Partial Public Class mainF
             ReadIni()
             ReadIniAdd()
         End If
+        ' クエリのファイル sql.dat がなければ空で作る（集計処理・クエリ設定が読む）
+        If My.Computer.FileSystem.FileExists(SinfoDir & "\AtData\sql.dat") = False Then SqlWriteInOut(New String() {})
 
         ' These are set after ReadIni, so they replace any font size loaded earlier.
         I_li_fontsize = 10

@@ -1335,9 +1335,9 @@ ERR_BOX:
     End Sub
     Private Sub printB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles printB.Click
         Try
-            ' After a reset the grid has one row and no data. A grid with fewer than two rows or
-            ' columns is therefore taken as empty, and nothing is printed.
-            If queryShowDGV.ColumnCount < 2 Or queryShowDGV.RowCount < 2 Then Exit Sub
+            ' 取消の後の表は列がなく 1 行だけなので、列が 2 未満の表は空として印刷しない（合計行のない
+            ' 棚卸用・クエリの表は 1 件でも印刷する）
+            If queryShowDGV.ColumnCount < 2 Or queryShowDGV.RowCount < 1 Then Exit Sub
             'プリターの使用する用紙の選択
             PapersSizePrint(SHpaperFlug, False)
 
@@ -1362,7 +1362,7 @@ ERR_BOX:
     Private Sub previewB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles previewB.Click
         Dim PPdialog As New System.Windows.Forms.PrintPreviewDialog()
         Try
-            If queryShowDGV.ColumnCount < 2 Or queryShowDGV.RowCount < 2 Then Exit Sub
+            If queryShowDGV.ColumnCount < 2 Or queryShowDGV.RowCount < 1 Then Exit Sub
             'プリターの使用する用紙の選択
             PapersSizePrint(SHpaperFlug, False)
 
@@ -1577,7 +1577,7 @@ ERR_BOX:
         Dim SaveFileName As String
         Dim save_file As Integer
 
-        Dim SHloopA, SHloopB As Short
+        Dim SHloopA, SHloopB, SHlast As Short
         Dim Sline As String
         'はじめに表示されるファイル名を設定する
         sqlSFD.FileName = S_file
@@ -1616,13 +1616,16 @@ ERR_BOX:
         save_file = FreeFile()
         FileOpen(save_file, SaveFileName, OpenMode.Append)
 
-        ' The last grid row is left out.
-        For SHloopA = 0 To queryShowDGV.RowCount - 2
+        ' 最後の行（合計・予備の行）は書かない。棚卸用・クエリ・epi の表にはその行がないので最後まで書き、
+        ' epi は空の 0 行目を飛ばす
+        SHlast = queryShowDGV.RowCount - 2
+        If sqlCH.Checked Or Bepi Or (SHquMode = 1 And tanaCH.Checked) Then SHlast += 1
+        For SHloopA = IIf(Bepi, 1, 0) To SHlast
             Sline = ""
             ' Saved-query and epi grids are written from column 0. Other layouts skip column 0.
             If sqlCH.Checked = True Or Bepi = True Then
                 For SHloopB = 0 To queryShowDGV.ColumnCount - 2
-                    If SHloopB = queryShowDGV.ColumnCount - 1 Then
+                    If SHloopB = queryShowDGV.ColumnCount - 2 Then
                         Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value
                     Else
                         Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value & ","
@@ -1630,7 +1633,7 @@ ERR_BOX:
                 Next
             Else
                 For SHloopB = 1 To queryShowDGV.ColumnCount - 2
-                    If SHloopB = queryShowDGV.ColumnCount - 1 Then
+                    If SHloopB = queryShowDGV.ColumnCount - 2 Then
                         Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value
                     Else
                         Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value & ","
@@ -1856,9 +1859,8 @@ ERR_BOX:
                 ' results.
                 If e.Button = Windows.Forms.MouseButtons.Right And e.RowIndex = -1 And sqlCH.Checked = False Then
                     If MsgBox(.Columns(e.ColumnIndex).HeaderCell.Value & " 列を削除しますか?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                        ' Columns.Remove with a string looks the column up by Name. This works
-                        ' only where a column's Name equals its header text.
-                        .Columns.Remove(CStr(.Columns(e.ColumnIndex).HeaderCell.Value))
+                        ' 押した列を位置で消す（名前が見出しと違う列・名前のない列もある）
+                        .Columns.RemoveAt(e.ColumnIndex)
                         If Len(SsumRow) > 0 Then
                             SBcolumus = SsumRow
                             Do While SBcolumus <> ""

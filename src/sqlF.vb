@@ -199,6 +199,8 @@ Err_sqlF_Load:
 
         Dim I_cnt, I_upper As Short
         Dim ST_buff As String
+        ' クエリを選んでいなければ削除しない
+        If Len(S_title) < 1 Then Exit Function
 
         If Bmsgbox = True Then
             ST_buff = MsgBox("データを削除します。よろしいですか？", MsgBoxStyle.YesNo)
@@ -214,17 +216,18 @@ Err_sqlF_Load:
             Next
         End If
 
-        ' A one-element array cannot shrink to a negative bound, so it is erased to Nothing, which
-        ' the IsNothing checks elsewhere expect.
+        ' 最後の一件を消したときは空の配列にして、終了時に空の sql.dat が書かれるようにする
         If UBound(Ssql) > 0 Then
             ReDim Preserve Ssql(I_upper)
         Else
             On Error Resume Next
-            Erase Ssql
+            ReDim Ssql(-1)
             On Error GoTo 0
         End If
 
         Call aa_BoxClear(1)
+        ' 続けて削除しても次のクエリを消さないように、選んだクエリを忘れる
+        Call aa_ClearData()
 
         aa_DeleteOk = True
     End Function
@@ -425,6 +428,8 @@ Err_sqlF_Load:
     Private Function aa_UpdateOk() As Boolean
         aa_UpdateOk = False
         Dim ST_buff As String
+        ' クエリを選んでいなければ更新しない
+        If Len(S_title) < 1 Then Exit Function
 
         Dim ST_select(4) As String
         ST_select(0) = Trim(titleCO.Text)
