@@ -1698,6 +1698,8 @@ ERR_BOX:
             ' error path included.
             With queryShowDGV
                 .Visible = False
+                ' ほかの結果の表と同じ設定にする（新しい行の欄をなくす。Mono では列のない新しい行が残り、描くときに落ちる）
+                FixDGVIndi(queryShowDGV)
                 '列幅の初期化
                 .ColumnCount = 10
                 ' Row 0 stays empty and data starts at row 1. RowCount is raised one row ahead of
