@@ -354,6 +354,7 @@ Partial Public Class mainF
         controlP.BringToFront()
         changeB.Text = "View(F10)"
         ClearDisp()
+        Lhistory_choiceID = 0   '参照した伝票を新しい入力の削除(F6)で消さない
         aa_BoxClear(1)
         aa_EnabledButtom(3)
         If mainOtherCO0.Enabled Then

@@ -608,7 +608,7 @@ Partial Public Class mainF
             Case 2  '入荷
                 If SHdivi > 0 Then
                     Scmd = InOutB.EnterData1InOut(contiA, Trim(Me.mainOtherCO0.Text), 2,
-                    Format(SHdivi, ""), 4, "", 1, Now, Now, 1, 4, 1, False, "", "", dataT, SImax, SIrecordSuu)
+                    "", 1, Format(SHdivi, ""), 4, Now, Now, 1, 4, 1, False, "", "", dataT, SImax, SIrecordSuu)  '区分は伝票の区分（EN_division）で絞る
 
                 Else
                     Scmd = InOutB.EnterData1InOut(contiA, Trim(Me.mainOtherCO0.Text), 2,
