@@ -700,6 +700,14 @@ Partial Public Class mainF
         End Select
     End Sub
 
+    '印刷の開始ごとに行数・ページ数・連番・合計を戻す（プレビュー画面の印刷ボタンからの印刷も先頭から）
+    Private Sub aa_PrintBegin(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+        Irow_count = 0
+        Ipage_count = 1
+        Irow_No = 1
+        ReDim DOcolSum(mainShowDGV.ColumnCount - 1)
+    End Sub
+
     ''' <summary>
     '''[機能]プレビュー ボタンクリックで実行
     ''' </summary>
@@ -724,6 +732,7 @@ Partial Public Class mainF
             'プレビュー
             '印刷ドキュメントを元に印刷イベントをセット（PrintDocument.PrintPageイベント）
             AddHandler PrinDocu.PrintPage, AddressOf aa_PrintMain
+            AddHandler PrinDocu.BeginPrint, AddressOf aa_PrintBegin
             PrePriView.Top = 0
             PrePriView.Left = 0
             PrePriView.Height = 800
@@ -738,6 +747,7 @@ Partial Public Class mainF
             ' Removed only after ShowDialog returns, since the dialog raises PrintPage while it is
             ' open.
             RemoveHandler PrinDocu.PrintPage, AddressOf aa_PrintMain
+            RemoveHandler PrinDocu.BeginPrint, AddressOf aa_PrintBegin
 
             FG_mainTitleShowIndi(Me, mainShowDGV, SHmode, False)
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
