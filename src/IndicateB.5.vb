@@ -95,10 +95,9 @@ Partial Module IndicateB
                 .Columns(7).HeaderText = "後在庫数"
                 Select Case Iflug
                     Case 1, 3, 4
-                        .Columns(8).HeaderText = "金額"
-                        .Columns(9).HeaderText = "後金額"
-                        .Columns(10).HeaderText = "登録日"
-                        .Columns(11).HeaderText = "最終更新日"
+                        .Columns(7).HeaderText = "金額"
+                        .Columns(8).HeaderText = "登録日"
+                        .Columns(9).HeaderText = "最終更新日"
                         .Columns(12).HeaderText = "印刷"
                     Case 2
                         .Columns(8).HeaderText = "実質在庫"

@@ -268,7 +268,7 @@ ERR_HANDLER:
         ' Every path after this line reaches CloseNewStockCON at the end. An early exit added in
         ' between would leave the connection open.
         co2 = OpenNewStockCON()
-        choiceID = Sdispose(26, IindiRow) 'この場合は選択した行の帳簿ID（履歴の場合は帳簿ID+枝番ー8桁）
+        choiceID = Val(Sdispose(26, IindiRow)) 'この場合は選択した行の帳簿ID（履歴の場合は帳簿ID+枝番ー8桁）
         Select Case SHmode
             Case 1  '注文
                 If MsgBox(Sdispose(24, IindiRow) & " 様・" & Sdispose(29, IindiRow) & " 付け・No " & Sdispose(26, IindiRow) & " の注文データを参照しますか?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
