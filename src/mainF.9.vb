@@ -164,7 +164,7 @@ Partial Public Class mainF
                             Loop
                             If Not mread.IsClosed Then mread.Close()
                             If r > 0 Then
-1:                              kcoms.CommandText = "SELECT * FROM reses WHERE Instr(R_kana,?)>0 AND Left(R_kizyunCode,9)=Left(?, 9) ORDER BY R_kana"
+1:                              kcoms.CommandText = "SELECT * FROM reses WHERE Instr(R_name,?)>0 AND Left(R_kizyunCode,9)=Left(?, 9) ORDER BY R_kana"
                                 kcoms.Parameters.Clear()
                                 kcoms.Parameters.AddWithValue("@R_kana", Sname)
                                 kcoms.Parameters.AddWithValue("@R_kizyunCode", Format(kread.Item("DR_standard"), ""))
