@@ -872,7 +872,7 @@ Module DisposeB
         For ifini = 0 To InsipsFiles.GetUpperBound(InsipsFiles.Rank - 1)
             If File.GetLastWriteTime(InsipsFiles(ifini)) < SLastDate Then
                 SLastDate = File.GetLastWriteTime(InsipsFiles(ifini))
-                SnsipsFileName = RightRight(InsipsFiles(ifini), "\")    'データファイル名設定
+                SnsipsFileName = Path.GetFileName(InsipsFiles(ifini))    'データファイル名設定（区切りが / の環境でも名前だけ）
                 ' Substring(2, 19) skips two characters and takes the next 19 as the slip key, so
                 ' a file name shorter than 21 characters throws here.
                 Soder_key = SnsipsFileName.Substring(2, 19)     '伝票番号取得

@@ -861,9 +861,9 @@ ErrorProc:        ' ***** エラー発生時の処理 *****
                 enterB.Enabled = False
                 outB.Enabled = False
                 ' Import is offered only in mode 3 with automatic connection off, and only when
-                ' the file resolved from SconnectName exists.
+                ' the source importB_Click reads exists (the NSIPS INDEX folder, or the SconnectName file).
                 If SHmode = 3 AndAlso BconnectAuto = False AndAlso _
-                  System.IO.File.Exists(GetOneFileName(SconnectName)) = True Then
+                  If(BconnectNsips, System.IO.Directory.Exists(SnsipsFolder & "\INDEX"), System.IO.File.Exists(GetOneFileName(SconnectName))) = True Then
                     importB.Visible = True
                 Else
                     importB.Visible = False
