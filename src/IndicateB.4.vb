@@ -94,11 +94,11 @@ Partial Module IndicateB
                     ' so a single parameter is added later, and only when this slot is filled.
                     PGsqlwhere(3) = " instr(DR_ID,?)>0"
                 Else
-                    ' For a prefix match, the compared length follows the search text. For
-                    ' example, Sdata "AB" gives left$(DR_ID,2)=? with "AB" bound.
+                    ' The compared length follows the search text, and DR_ID must have that same
+                    ' length, so Sdata "12" finds DR_ID 12 only, not 120 to 129.
                     ICWhere = Len(Sdata)
                     PGsqlwhere(3) = " left$(DR_ID," & _
-                            CStr(ICWhere) & ")=?"
+                            CStr(ICWhere) & ")=? AND len(DR_ID)=" & CStr(ICWhere)
                 End If
             Case 4
                 If Bflug4 Then

@@ -155,7 +155,7 @@ Partial Public Class mainF
                         ' The requested amount is quantity times the factor SeekStrRight reads
                         ' from mainPackCO.Text: 3 × 10 = 30, refused when END_gross is 25. Every
                         ' matching row is tested, and each excess shows its own message.
-                        If CShort(Val(mainNumberT.Text)) * Val(SeekStrRight(mainPackCO.Text, "|", 4)) > CSng(eConR.Item("END_gross")) Then
+                        If Val(mainNumberT.Text) * Val(SeekStrRight(mainPackCO.Text, "|", 4)) > CSng(eConR.Item("END_gross")) Then
                             MsgBox("数量が在庫量を超えています。")
                             i5 = True
                         End If
@@ -170,7 +170,7 @@ Partial Public Class mainF
                         CloseNewStockCON(StockCON)
                         Exit Sub
                     End If
-                ElseIf CShort(Val(mainNumberT.Text)) > InOutB.DEst_num Then
+                ElseIf Val(mainNumberT.Text) > InOutB.DEst_num Then
                     MsgBox("数量が在庫量を超えています。")
                     mainNumberT.Focus()
                     CloseNewStockCON(StockCON)
@@ -354,6 +354,7 @@ Partial Public Class mainF
         controlP.BringToFront()
         changeB.Text = "View(F10)"
         ClearDisp()
+        Lhistory_choiceID = 0   '参照した伝票を新しい入力の削除(F6)で消さない
         aa_BoxClear(1)
         aa_EnabledButtom(3)
         If mainOtherCO0.Enabled Then
@@ -373,23 +374,25 @@ Partial Public Class mainF
         Dimput = CDate(Format(CDate(mainDateT.Text), "yyyy/MM/dd") & Format(Now, " HH:mm:ss"))
         '入力終了
         Dim InOutCON As New OleDbConnection
+        Dim Bsave As Boolean = False
         InOutCON = OpenNewStockCON()
         ' Each mode redraws the grid with layout 2 before saving through its matching Add routine.
         ' Mode 0 saves nothing but still opens and closes the connection.
         If SHmode = 1 Then
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
-            OrderAddInOut(InOutCON)
+            Bsave = OrderAddInOut(InOutCON)
         ElseIf SHmode = 2 Then '院内入庫
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
-            EnterAddInOut(InOutCON)
+            Bsave = EnterAddInOut(InOutCON)
 
         ElseIf SHmode = 3 Then '出庫の場合
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
-            OutAddInOut(InOutCON)
+            Bsave = OutAddInOut(InOutCON)
         End If
         CloseNewStockCON(InOutCON)
 
-        aa_EnabledButtom(5)
+        '保存できなかった時は入力中のまま（明細を直して再保存できる）
+        If Bsave Then aa_EnabledButtom(5)
     End Sub
 
     Private Sub mainRegulaT_Enter(sender As Object, e As System.EventArgs) Handles mainRegulaT.Enter
@@ -699,6 +702,14 @@ Partial Public Class mainF
         End Select
     End Sub
 
+    '印刷の開始ごとに行数・ページ数・連番・合計を戻す（プレビュー画面の印刷ボタンからの印刷も先頭から）
+    Private Sub aa_PrintBegin(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+        Irow_count = 0
+        Ipage_count = 1
+        Irow_No = 1
+        ReDim DOcolSum(mainShowDGV.ColumnCount - 1)
+    End Sub
+
     ''' <summary>
     '''[機能]プレビュー ボタンクリックで実行
     ''' </summary>
@@ -723,6 +734,7 @@ Partial Public Class mainF
             'プレビュー
             '印刷ドキュメントを元に印刷イベントをセット（PrintDocument.PrintPageイベント）
             AddHandler PrinDocu.PrintPage, AddressOf aa_PrintMain
+            AddHandler PrinDocu.BeginPrint, AddressOf aa_PrintBegin
             PrePriView.Top = 0
             PrePriView.Left = 0
             PrePriView.Height = 800
@@ -737,6 +749,7 @@ Partial Public Class mainF
             ' Removed only after ShowDialog returns, since the dialog raises PrintPage while it is
             ' open.
             RemoveHandler PrinDocu.PrintPage, AddressOf aa_PrintMain
+            RemoveHandler PrinDocu.BeginPrint, AddressOf aa_PrintBegin
 
             FG_mainTitleShowIndi(Me, mainShowDGV, SHmode, False)
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
