@@ -354,6 +354,7 @@ Partial Public Class mainF
         controlP.BringToFront()
         changeB.Text = "View(F10)"
         ClearDisp()
+        Lhistory_choiceID = 0   '参照した伝票を新しい入力の削除(F6)で消さない
         aa_BoxClear(1)
         aa_EnabledButtom(3)
         If mainOtherCO0.Enabled Then
@@ -701,6 +702,14 @@ Partial Public Class mainF
         End Select
     End Sub
 
+    '印刷の開始ごとに行数・ページ数・連番・合計を戻す（プレビュー画面の印刷ボタンからの印刷も先頭から）
+    Private Sub aa_PrintBegin(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+        Irow_count = 0
+        Ipage_count = 1
+        Irow_No = 1
+        ReDim DOcolSum(mainShowDGV.ColumnCount - 1)
+    End Sub
+
     ''' <summary>
     '''[機能]プレビュー ボタンクリックで実行
     ''' </summary>
@@ -725,6 +734,7 @@ Partial Public Class mainF
             'プレビュー
             '印刷ドキュメントを元に印刷イベントをセット（PrintDocument.PrintPageイベント）
             AddHandler PrinDocu.PrintPage, AddressOf aa_PrintMain
+            AddHandler PrinDocu.BeginPrint, AddressOf aa_PrintBegin
             PrePriView.Top = 0
             PrePriView.Left = 0
             PrePriView.Height = 800
@@ -739,6 +749,7 @@ Partial Public Class mainF
             ' Removed only after ShowDialog returns, since the dialog raises PrintPage while it is
             ' open.
             RemoveHandler PrinDocu.PrintPage, AddressOf aa_PrintMain
+            RemoveHandler PrinDocu.BeginPrint, AddressOf aa_PrintBegin
 
             FG_mainTitleShowIndi(Me, mainShowDGV, SHmode, False)
             FG_mainShowIndi(Me, mainShowDGV, SHmode, 2, False)
