@@ -112,4 +112,22 @@ Public Module Gui
             Return t
         End Using
     End Function
+
+    ''' <summary>画面の非公開のハンドラ（Handles でつないだもの）を名前で呼ぶ。e を省くと EventArgs.Empty。</summary>
+    Public Sub Fire(ByVal o As Object, ByVal name As String, ByVal sender As Object, Optional ByVal e As EventArgs = Nothing)
+        o.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(o, {sender, If(e, EventArgs.Empty)})
+    End Sub
+
+    ''' <summary>文字を入れて Enter を押し、KeyPress のハンドラ name を呼ぶ（コンボボックスに打ち込むとリストの選択は外れる）。</summary>
+    Public Sub Key(ByVal o As Object, ByVal name As String, ByVal box As Control, ByVal text As String)
+        If TypeOf box Is ComboBox Then DirectCast(box, ComboBox).SelectedIndex = -1
+        box.Text = text
+        Fire(o, name, box, New KeyPressEventArgs(ChrW(13)))
+    End Sub
+
+    ''' <summary>一覧から text を含む項目を選び、ハンドラ name があれば呼ぶ。</summary>
+    Public Sub Pick(ByVal o As Object, ByVal co As ComboBox, ByVal name As String, ByVal text As String)
+        co.SelectedIndex = co.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).Contains(text))
+        If name IsNot Nothing Then Fire(o, name, co)
+    End Sub
 End Module

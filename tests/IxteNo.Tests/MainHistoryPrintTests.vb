@@ -4,20 +4,6 @@ Imports System.Reflection
 ' 主画面の履歴参照・印刷・プレビュー・csv出力・不足品／不動品・医薬品マスタとの同期（M6-M11）
 Public Class MainHistoryPrintTests
 
-    Friend Shared Sub Handler(ByVal f As Object, ByVal name As String, ByVal sender As Object, Optional ByVal e As EventArgs = Nothing)
-        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, {sender, If(e, EventArgs.Empty)})
-    End Sub
-
-    Friend Shared Sub Key(ByVal f As mainF, ByVal box As Control, ByVal name As String, ByVal text As String)
-        box.Text = text
-        Handler(f, name, box, New KeyPressEventArgs(ChrW(13)))
-    End Sub
-
-    Friend Shared Sub Pick(ByVal f As mainF, ByVal co As ComboBox, ByVal name As String, ByVal text As String)
-        co.SelectedIndex = co.Items.Cast(Of Object).ToList().FindIndex(Function(o) CStr(o).Contains(text))
-        Handler(f, name, co)
-    End Sub
-
     Friend Shared Function Field(ByVal f As mainF, ByVal name As String) As Object
         Return GetType(mainF).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
@@ -54,12 +40,12 @@ Public Class MainHistoryPrintTests
         For i = 0 To lines.Length - 1 Step 2
             Pick(f, f.mainDrugCO0, "MaindrugCO_SelectionChangeCommitted", lines(i))
             If mode = 2 Then
-                Key(f, f.mainLotT, "mainLotT_KeyPress", "L" & i)
-                Key(f, f.mainPeriodT, "mainPeriodT_KeyPress", "2030/12")
-                Key(f, f.mainPriceT, "mainPriceT_KeyPress", "1000")
+                Key(f, "mainLotT_KeyPress", f.mainLotT, "L" & i)
+                Key(f, "mainPeriodT_KeyPress", f.mainPeriodT, "2030/12")
+                Key(f, "mainPriceT_KeyPress", f.mainPriceT, "1000")
                 f.mainRegulaT.Text = "250"
             End If
-            Key(f, f.mainNumberT, "mainNumberT_KeyPress", lines(i + 1))
+            Key(f, "mainNumberT_KeyPress", f.mainNumberT, lines(i + 1))
         Next
         f.syuryouB.PerformClick()
     End Sub
@@ -80,7 +66,7 @@ Public Class MainHistoryPrintTests
     Private Shared Sub Reopen(ByVal f As mainF, ByVal row As Integer)
         f.indicateDGV.CurrentCell = f.indicateDGV(0, row)
         Answers.Enqueue("Yes")
-        Handler(f, "indicateDGV_CellClick", f.indicateDGV, New DataGridViewCellEventArgs(0, row))
+        Fire(f, "indicateDGV_CellClick", f.indicateDGV, New DataGridViewCellEventArgs(0, row))
     End Sub
 
     ' 帳票を選んで印刷(F8)。プリンタの代わりにプレビュー用のコントローラーで受け、1ページの画像を返す
@@ -165,12 +151,12 @@ Public Class MainHistoryPrintTests
                f.startB.PerformClick()
                Pick(f, f.mainOtherCO0, "mainOtherCO_SelectionChangeCommitted", "卸A")
                Pick(f, f.mainDrugCO0, "MaindrugCO_SelectionChangeCommitted", "ムコスタ")
-               Key(f, f.mainLotT, "mainLotT_KeyPress", "X")
-               Key(f, f.mainPeriodT, "mainPeriodT_KeyPress", "2030/12")
-               Key(f, f.mainPriceT, "mainPriceT_KeyPress", "1000")
-               Key(f, f.mainNumberT, "mainNumberT_KeyPress", "1")
+               Key(f, "mainLotT_KeyPress", f.mainLotT, "X")
+               Key(f, "mainPeriodT_KeyPress", f.mainPeriodT, "2030/12")
+               Key(f, "mainPriceT_KeyPress", f.mainPriceT, "1000")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
                f.mainShowDGV.CurrentCell = f.mainShowDGV(0, 0)
-               Handler(f, "mainShowDGV_MouseUp", f.mainShowDGV, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+               Fire(f, "mainShowDGV_MouseUp", f.mainShowDGV, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                f.delB.PerformClick()
                Assert.Equal(0, f.mainShowDGV.RowCount)
            End Sub)
@@ -305,7 +291,7 @@ Public Class MainHistoryPrintTests
                    Assert.Equal({"ロキソニン錠60mg", "250", "200", "2020", "2024年 01月 05日", Format(old, "yyyy年 MM月 dd日")}, {1, 5, 6, 7, 8, 9}.Select(Function(c) CStr(g(c, 0).FormattedValue)))
                    Assert.Equal({"合計", "2020"}, {CStr(g(6, 1).Value), CStr(g(7, 1).Value)})
                    g.CurrentCell = g(1, 0)
-                   Handler(f, "indicateDGV_CellClick", g, New DataGridViewCellEventArgs(1, 0))
+                   Fire(f, "indicateDGV_CellClick", g, New DataGridViewCellEventArgs(1, 0))
                Next
            End Sub)
     End Sub

@@ -4,18 +4,6 @@ Imports System.Reflection
 ' 相手先 ID：1 調剤、2 廃棄、3 卸A、4 卸B。医薬品 ID：1 ロキソニン（100 錠の箱）、2 ムコスタ（500 錠の箱）。
 Public Class MainSlipTests
 
-    ' 非公開のイベントハンドラを呼ぶ
-    Private Shared Sub Fire(ByVal f As mainF, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
-        f.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, {sender, e})
-    End Sub
-
-    ' 文字を入れて Enter を押す（コンボボックスに打ち込むとリストの選択は外れる）
-    Private Shared Sub Enter(ByVal f As mainF, ByVal handler As String, ByVal box As Control, ByVal text As String)
-        If TypeOf box Is ComboBox Then DirectCast(box, ComboBox).SelectedIndex = -1
-        box.Text = text
-        Fire(f, handler, box, New KeyPressEventArgs(ChrW(13)))
-    End Sub
-
     ' 卸と医薬品・パッケージをプログラムの登録ルーチンで入れる
     Private Shared Sub Seed(Optional ByVal Bmore As Boolean = False)
         Dim con = MainB.OpenNewStockCON()
@@ -42,7 +30,7 @@ Public Class MainSlipTests
 
     ' 相手先を入れて Enter（J4）
     Private Shared Sub Partner(ByVal f As mainF, ByVal name As String)
-        Enter(f, "mainOtherCO0_KeyPress", f.mainOtherCO0, name)
+        Key(f, "mainOtherCO0_KeyPress", f.mainOtherCO0, name)
     End Sub
 
     ' 発注伝票を一枚（医薬品名, 梱数 の組）
@@ -52,8 +40,8 @@ Public Class MainSlipTests
         Answers.Enqueue("No")
         Partner(f, "卸A")
         For i = 0 To lines.Length - 1 Step 2
-            Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, lines(i))
-            Enter(f, "mainNumberT_KeyPress", f.mainNumberT, lines(i + 1))
+            Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, lines(i))
+            Key(f, "mainNumberT_KeyPress", f.mainNumberT, lines(i + 1))
         Next
         f.syuryouB.PerformClick()
         f.cancelB.PerformClick()
@@ -61,12 +49,12 @@ Public Class MainSlipTests
 
     ' 入庫の一行（医薬品名 Enter、Lot、使用期限、適正在庫数、単価、数量 Enter）
     Private Shared Sub Line(ByVal f As mainF, ByVal drug As String, ByVal lot As String, ByVal period As String, ByVal price As String, ByVal number As String)
-        Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, drug)
-        Enter(f, "mainLotT_KeyPress", f.mainLotT, lot)
-        Enter(f, "mainPeriodT_KeyPress", f.mainPeriodT, period)
-        If f.mainRegulaT.Text = "" Then Enter(f, "mainRegulaT_KeyPress", f.mainRegulaT, "500")
-        Enter(f, "mainPriceT_KeyPress", f.mainPriceT, price)
-        Enter(f, "mainNumberT_KeyPress", f.mainNumberT, number)
+        Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, drug)
+        Key(f, "mainLotT_KeyPress", f.mainLotT, lot)
+        Key(f, "mainPeriodT_KeyPress", f.mainPeriodT, period)
+        If f.mainRegulaT.Text = "" Then Key(f, "mainRegulaT_KeyPress", f.mainRegulaT, "500")
+        Key(f, "mainPriceT_KeyPress", f.mainPriceT, price)
+        Key(f, "mainNumberT_KeyPress", f.mainNumberT, number)
     End Sub
 
     ' 入庫伝票を一枚（梱包品、未入庫注文品リストは出さない）
@@ -125,10 +113,10 @@ Public Class MainSlipTests
                Answers.Enqueue("Yes")
                Partner(f, "卸A")
                Assert.Equal("1-仕入", f.mainDiviCO.Text)
-               Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ムコスタ")
+               Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ムコスタ")
                Assert.Equal("1-梱包品", f.mainStateCO.Text)
                Assert.Equal("4987123400015", f.mainJanT.Text)
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "4")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "4")
                Assert.Equal(13, f.mainShowDGV.ColumnCount)
                Assert.Equal("1|ロキソニン錠60mg||10.1|錠|4987123456784|PTP|10|100|第一|2|200|500", Row(f.mainShowDGV, 0))
                Assert.Equal("2|ムコスタ錠100mg||11.3|錠|4987123400015|PTP|10|500|大塚|4|0|0", Row(f.mainShowDGV, 1))
@@ -187,9 +175,9 @@ Public Class MainSlipTests
                Issue(f, "調剤")
                Assert.Equal("1-調剤", f.mainDiviCO.Text)
                Assert.Equal("2-非梱包品", f.mainStateCO.Text)
-               Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ロキソニン")
+               Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ロキソニン")
                Assert.Equal("L0|2020/01|10.1", f.mainLotT.Text & "|" & f.mainPeriodT.Text & "|" & f.mainPriceT.Text)
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "150")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "150")
                Assert.Equal("1,515", f.mainSumL.Text)
                f.syuryouB.PerformClick()
                f.cancelB.PerformClick()
@@ -197,12 +185,12 @@ Public Class MainSlipTests
                Issue(f, "卸A")
                Assert.Equal("3-返品", f.mainDiviCO.Text)
                Assert.Equal("1-梱包品", f.mainStateCO.Text)
-               Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ロキソニン")
+               Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ロキソニン")
                Assert.Equal(1, f.mainPackCO.Items.Count)
                Assert.Equal("L1|1000|個", f.mainLotT.Text & "|" & f.mainPriceT.Text & "|" & f.taniL.Text)
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "2")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "2")
                Assert.Contains("数量が在庫量を超えています。", Messages)
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
                Assert.Equal("1|ロキソニン錠60mg||10.1|錠|PTP|100|第一|L1|2035/06|1000|1|1000|80|1080|1010|-6.93", Row(f.mainShowDGV, 0))
                f.syuryouB.PerformClick()
                f.cancelB.PerformClick()
@@ -233,19 +221,19 @@ Public Class MainSlipTests
                f.enterB.PerformClick()
                f.startB.PerformClick()
                Partner(f, "卸A")
-               Enter(f, "mainJanT_KeyPress", f.mainJanT, "4987123456784")
+               Key(f, "mainJanT_KeyPress", f.mainJanT, "4987123456784")
                Assert.Equal("ロキソニン錠60mg", f.mainDrugCO0.Text)
                Assert.StartsWith("4987123456784  |PTP", f.mainPackCO.Text)
-               Enter(f, "mainLotT_KeyPress", f.mainLotT, "L1")
-               Enter(f, "mainPeriodT_KeyPress", f.mainPeriodT, "2030/1")
-               Enter(f, "mainRegulaT_KeyPress", f.mainRegulaT, "5")
-               Enter(f, "mainPriceT_KeyPress", f.mainPriceT, "1000")
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
-               Enter(f, "mainJanT_KeyPress", f.mainJanT, "(01)14987123400012(17)290630(10)AB12")
+               Key(f, "mainLotT_KeyPress", f.mainLotT, "L1")
+               Key(f, "mainPeriodT_KeyPress", f.mainPeriodT, "2030/1")
+               Key(f, "mainRegulaT_KeyPress", f.mainRegulaT, "5")
+               Key(f, "mainPriceT_KeyPress", f.mainPriceT, "1000")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
+               Key(f, "mainJanT_KeyPress", f.mainJanT, "(01)14987123400012(17)290630(10)AB12")
                Assert.Equal("ムコスタ錠100mg|4987123400015|AB12|2029/06", f.mainDrugCO0.Text & "|" & f.mainJanT.Text & "|" & f.mainLotT.Text & "|" & f.mainPeriodT.Text)
-               Enter(f, "mainRegulaT_KeyPress", f.mainRegulaT, "5")
-               Enter(f, "mainPriceT_KeyPress", f.mainPriceT, "2000")
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "2")
+               Key(f, "mainRegulaT_KeyPress", f.mainRegulaT, "5")
+               Key(f, "mainPriceT_KeyPress", f.mainPriceT, "2000")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "2")
                f.syuryouB.PerformClick()
            End Sub)
         Assert.Equal("1,1,L1,2030/01,1,100;2,2,AB12,2029/06,2,1000", Q("SELECT END_dr_ID,END_pa_ID,END_lot,END_period,END_number,END_gross FROM enterDrs"))
@@ -266,7 +254,7 @@ Public Class MainSlipTests
                Assert.Equal(0, f.mainShowDGV.RowCount)
                Assert.Equal("", f.mainSumL.Text)
                ' 医薬品なしの行は保存に失敗し、伝票は入力中のまま
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
                Assert.Contains("医薬品データが読み込めませんでした。", Messages)
                f.syuryouB.PerformClick()
                Assert.Equal("取消(F7)", f.cancelB.Text)
@@ -346,24 +334,24 @@ Public Class MainSlipTests
                Receipt(f, "薬10", "K1", "2035/6", "1")
                Receipt(f, "ロキソニン", "L1", "2035/6", "500", "卸B")
                Issue(f, "調剤")
-               Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ロキソニン")
+               Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, "ロキソニン")
                Messages.Clear()
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "")
                Assert.Empty(Messages)
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "4O")
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "60000")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "4O")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "60000")
                Assert.Equal({"数字以外のデータが入力されているか、数量が入力範囲を超えています。", "数量が在庫量を超えています。"}, Messages)
                Assert.Equal(0, DisposeB.IdispSuu)
-               Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "40000")
+               Key(f, "mainNumberT_KeyPress", f.mainNumberT, "40000")
                Assert.Equal("40000", f.mainShowDGV.Item(11, 0).Value)
-               Enter(f, "mainJanT_KeyPress", f.mainJanT, "4900000000003")
+               Key(f, "mainJanT_KeyPress", f.mainJanT, "4900000000003")
                Assert.Equal("JANコードが登録されていません。", Messages.Last())
                Assert.Equal("", f.mainJanT.Text)
                f.cancelB.PerformClick()
                Issue(f, "卸A")
-               Enter(f, "mainJanT_KeyPress", f.mainJanT, "4987123456784")
+               Key(f, "mainJanT_KeyPress", f.mainJanT, "4987123456784")
                Assert.Equal("在庫していないか、他の卸から入荷した医薬品です。", Messages.Last())
-               Enter(f, "mainJanT_KeyPress", f.mainJanT, "4987123400107")
+               Key(f, "mainJanT_KeyPress", f.mainJanT, "4987123400107")
                Assert.Equal("K1", f.mainLotT.Text)
            End Sub)
     End Sub
@@ -392,8 +380,8 @@ Public Class MainSlipTests
                Partner(f, "卸A")
                For Each n In {"アムロジン", "ガスター", "アムロジン"}
                    Answers.Enqueue("Yes")
-                   Enter(f, "MaindrugCO_KeyPress", f.mainDrugCO0, n)
-                   Enter(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
+                   Key(f, "MaindrugCO_KeyPress", f.mainDrugCO0, n)
+                   Key(f, "mainNumberT_KeyPress", f.mainNumberT, "1")
                Next
                f.syuryouB.PerformClick()
            End Sub)

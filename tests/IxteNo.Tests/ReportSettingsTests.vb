@@ -9,17 +9,6 @@ Public Class ReportSettingsTests
     Private Shared ReadOnly SJis As Encoding = Encoding.GetEncoding("shift_jis")
     Private Shared ReadOnly SqlDat As String = Path.Combine(DataDir, "AtData", "sql.dat")
 
-    ''' <summary>Private のハンドラを呼ぶ。</summary>
-    Private Shared Sub Fire(ByVal o As Object, ByVal name As String, ParamArray args() As Object)
-        o.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
-    End Sub
-
-    ''' <summary>一覧から text を含む項目を選ぶ（handler があればそれも呼ぶ）。</summary>
-    Private Shared Sub Pick(ByVal o As Object, ByVal co As ComboBox, ByVal handler As String, ByVal text As String)
-        co.SelectedIndex = co.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).Contains(text))
-        If handler IsNot Nothing Then Fire(o, handler, co, EventArgs.Empty)
-    End Sub
-
     ''' <summary>プログラムの接続につないだコマンド（OleDb の型はテストから名指しできない）。</summary>
     Private Shared Function Cmd(ByVal con As Object, ByVal sql As String) As Object
         Cmd = Activator.CreateInstance(GetType(MainB).Assembly.GetType("System.Data.OleDb.OleDbCommand"))
