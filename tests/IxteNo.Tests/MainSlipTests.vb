@@ -223,7 +223,8 @@ Public Class MainSlipTests
                Partner(f, "卸A")
                Key(f, "mainJanT_KeyPress", f.mainJanT, "4987123456784")
                Assert.Equal("ロキソニン錠60mg", f.mainDrugCO0.Text)
-               Assert.StartsWith("4987123456784  |PTP", f.mainPackCO.Text)
+               ' 一覧の行は Shift-JIS のバイト数で揃える（全角の「第一」は 4 バイト、残り 11 桁を空白で埋める）
+               Assert.Equal("4987123456784  |PTP       |     100|第一" & Space(11), f.mainPackCO.Text)
                Key(f, "mainLotT_KeyPress", f.mainLotT, "L1")
                Key(f, "mainPeriodT_KeyPress", f.mainPeriodT, "2030/1")
                Key(f, "mainRegulaT_KeyPress", f.mainRegulaT, "5")
