@@ -84,6 +84,7 @@ Public Module Gui
                    c.Close()
                Next
                If Directory.Exists(DataDir) AndAlso Not File.Exists(DataDir & ".test") Then Directory.Move(DataDir, DataDir & ".bak-" & Format(Now, "yyyyMMddHHmmss"))
+               Directory.CreateDirectory(Path.GetDirectoryName(DataDir))
                File.WriteAllText(DataDir & ".test", "")
                If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
                Messages.Clear()
