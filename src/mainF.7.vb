@@ -746,6 +746,8 @@ Partial Public Class mainF
 
             '印刷処理のプレビューを実行
             PrePriView.ShowDialog()
+            ' Mono のプレビュー画面は文書の PrintController を替えるので、印刷(F8)のために戻す
+            PrinDocu.PrintController = New StandardPrintController
             ' Removed only after ShowDialog returns, since the dialog raises PrintPage while it is
             ' open.
             RemoveHandler PrinDocu.PrintPage, AddressOf aa_PrintMain

@@ -1388,6 +1388,8 @@ ERR_BOX:
             PPdialog.Document = PrinDocu
             'フォームをモーダル表示
             PPdialog.ShowDialog()
+            ' Mono のプレビュー画面は文書の PrintController を替えるので、印刷のために戻す
+            PrinDocu.PrintController = New StandardPrintController
             RemoveHandler PrinDocu.PrintPage, AddressOf aa_PrintQuery
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)

@@ -252,6 +252,33 @@ Public Class MainHistoryPrintTests
         Assert.Equal(Ink(direct), Ink(fromPreview))
     End Sub
 
+    ' M7・M8：プレビューを閉じた後の印刷(F8)もプリンタ（CUPS の既定のキュー）に届く
+    <Fact>
+    Public Sub PrintAfterPreviewReachesPrinter()
+        Dim f = FreshMain()
+        Ui(Sub()
+               Seed(f)
+               Slip(f, 2, "卸A", {"ロキソニン", "2"})
+               f.tableRBno.Checked = True
+               Gui.Dialog = Sub(d)
+                                CType(d, PrintPreviewDialog).PrintPreviewControl.Refresh()
+                                Application.DoEvents()
+                                d.Close()
+                            End Sub
+               f.previewB.PerformClick()
+               Dim last = LastJob()
+               f.printB.PerformClick()
+               Assert.True(LastJob() > last)
+           End Sub)
+    End Sub
+
+    ' プリンタ（CUPS）が受けた最後の印刷ジョブの番号
+    Private Shared Function LastJob() As Integer
+        Using p = Process.Start(New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd().Split({ChrW(10)}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) CInt(l.Split(" "c)(0).Split("-"c).Last())).DefaultIfEmpty(0).Max()
+        End Using
+    End Function
+
     ' M9：csv出力で表の行がそのまま1行ずつ書かれる
     <Fact>
     Public Sub CsvExportWritesGridRows()
