@@ -1690,8 +1690,8 @@ ERR_BOX:
             DTime(1) = Now
 
             If quDateFrontDTP.Checked = True And quDateBackDTP.Checked = True Then
-                DTime(0) = quDateFrontDTP.Value
-                DTime(1) = quDateBackDTP.Value
+                DTime(0) = quDateFrontDTP.Value.Date '日付だけ（時刻があると日数が一日少なくなる）
+                DTime(1) = quDateBackDTP.Value.Date
             Else
                 MsgBox("日付を設定してください。")
                 Exit Sub

@@ -244,18 +244,21 @@ Public Class ReportSettingsTests
         End Sub)
     End Sub
 
-    ''' <summary>Q9：epi は期間の日ごとに採用品の調剤出庫数を並べ、csv出力はその行だけを書く。</summary>
+    ''' <summary>
+    ''' Q9：epi は期間の日ごとに採用品の調剤出庫数を並べ、csv出力はその行だけを書く。
+    ''' 日付の部品の時刻（後ろの日付が前の日付より早い時刻）によらず終わりの日まで並べる。
+    ''' </summary>
     <Fact>
     Public Sub EpiListsDailyUsageOfAdoptedDrugs()
         Open(Of queryF)(Data().stockQueryM, Sub(q)
-            q.quDateFrontDTP.Checked = True : q.quDateFrontDTP.Value = #5/1/2024#
-            q.quDateBackDTP.Checked = True : q.quDateBackDTP.Value = #5/3/2024#
+            q.quDateFrontDTP.Checked = True : q.quDateFrontDTP.Value = #4/30/2024 9:00:01 AM#
+            q.quDateBackDTP.Checked = True : q.quDateBackDTP.Value = #5/2/2024 9:00:00 AM#
             q.epiB.PerformClick()
             Assert.Equal(4, Grid(q).Length)
-            Assert.Equal("20240502||1149019F1||||30.00|ロキソニン錠60mg||", Grid(q)(2))
-            Assert.Equal({"20240501,,1149019F1,,,,0.00,ロキソニン錠60mg,",
-                          "20240502,,1149019F1,,,,30.00,ロキソニン錠60mg,",
-                          "20240503,,1149019F1,,,,0.00,ロキソニン錠60mg,"}, Csv(q))
+            Assert.Equal("20240502||1149019F1||||30.00|ロキソニン錠60mg||", Grid(q)(3))
+            Assert.Equal({"20240430,,1149019F1,,,,0.00,ロキソニン錠60mg,",
+                          "20240501,,1149019F1,,,,0.00,ロキソニン錠60mg,",
+                          "20240502,,1149019F1,,,,30.00,ロキソニン錠60mg,"}, Csv(q))
         End Sub)
     End Sub
 
