@@ -1850,7 +1850,7 @@ ERR_BOX:
             kigenCH.Checked = False
         End If
     End Sub
-    Private Sub queryShowDGV_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles queryShowDGV.CellMouseUp
+    Private Sub queryShowDGV_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles queryShowDGV.ColumnHeaderMouseClick
         Dim OLD_index As Boolean
         Dim SSnum As Integer
         Dim SBnum As Short = 0
@@ -1865,6 +1865,7 @@ ERR_BOX:
                     If MsgBox(.Columns(e.ColumnIndex).HeaderCell.Value & " 列を削除しますか?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         ' 押した列を位置で消す（名前が見出しと違う列・名前のない列もある）
                         .Columns.RemoveAt(e.ColumnIndex)
+                        .Refresh() 'Mono は消した列をクリックまで描き直さないので、ここで描き直す
                         If Len(SsumRow) > 0 Then
                             SBcolumus = SsumRow
                             Do While SBcolumus <> ""

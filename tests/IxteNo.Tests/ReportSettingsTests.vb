@@ -269,7 +269,12 @@ Public Class ReportSettingsTests
             q.abcB.PerformClick()
             q.practiceB.PerformClick()
             Answers.Enqueue("Yes")
-            Fire(q, "queryShowDGV_CellMouseUp", q.queryShowDGV, New DataGridViewCellMouseEventArgs(5, -1, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
+            ' 見出しを右ボタンでクリックする（押す・離す・クリック。表自身がイベントを起こす）
+            Dim r = q.queryShowDGV.GetCellDisplayRectangle(5, -1, False)
+            Dim m As New MouseEventArgs(MouseButtons.Right, 1, r.X + 5, r.Y + 5, 0)
+            For Each h In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                GetType(DataGridView).GetMethod(h, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.queryShowDGV, {m})
+            Next
             Assert.Equal("No|医薬品名|最終更新日|出庫回数|出庫数量|後発数量|単位|薬価|在庫数|金額|税額|税込金額|印", Heads(q))
         End Sub)
         Assert.Equal({"後発回数 列を削除しますか?"}, Messages)
