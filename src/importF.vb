@@ -52,7 +52,7 @@ Public Class importF
         fileSaveSFD.Filter = "テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
         fileSaveSFD.FilterIndex = 1
         fileSaveSFD.FileName = "AtOutLog.txt"
-        fileSaveSFD.ShowDialog()
+        If fileSaveSFD.ShowDialog() <> DialogResult.OK Then Exit Sub 'キャンセルのときは書かない
         Boutsyo = fileSaveSFD.FileName
         Bprint = FreeFile()
         FileOpen(Bprint, Boutsyo, OpenMode.Output)
