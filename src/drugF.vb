@@ -494,9 +494,10 @@ L0:
     Private Sub drugfuriganaT_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles drugFuriganaT.KeyPress
         Dim Asc As Integer = Microsoft.VisualBasic.Strings.Asc(e.KeyChar)
 
-        If Asc = 13 And Not drugFuriganaT.Text = "" Then
+        ' Enter は改行にしない。次へ進むのは読みがあるときだけ
+        If Asc = 13 Then
             Asc = 0
-            If I_dr_continue <> 0 Then
+            If I_dr_continue <> 0 And Not drugFuriganaT.Text = "" Then
                 If drugCodeT.Enabled Then drugCodeT.Focus()
             End If
         ElseIf Asc = 9 Then

@@ -634,10 +634,10 @@ aa_Load_otherF_Error:
         '   Memo        : 
         '----------------------------------------------------------------------------------
         Dim KeyAscii As Integer = Asc(e.KeyChar)
-        ' Enter needs a non-empty reading here; with an empty box, focus stays put.
-        If KeyAscii = 13 And Me.otherFuriganaT.Text <> "" Then
+        ' Enter は改行にしない。次へ進むのは読みがあるときだけ（空ならここにとどまる）
+        If KeyAscii = 13 Then
             KeyAscii = 0
-            If I_ot_continue <> 0 Then
+            If I_ot_continue <> 0 And Me.otherFuriganaT.Text <> "" Then
                 If Me.otherDivisionCO.Enabled = True Then
                     Me.otherDivisionCO.Focus()
                 End If

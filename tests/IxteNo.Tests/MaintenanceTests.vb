@@ -152,6 +152,31 @@ Public Class MaintenanceTests
         Shown("データを更新します。よろしいですか？", "データを削除します。よろしいですか？", "データを削除します。")
     End Sub
 
+    ' O1：名前から移ってきた Enter を空のフリガナで受けても改行にならず、その相手先は主画面でカナから見つかる
+    <Fact>
+    Public Sub PartnerEnteredWithEnterIsFoundByKana()
+        Dim m = FreshMain()
+        Dim f = Open(Of otherF)(m, m.DataOtherM)
+        Ui(Sub()
+               f.addB.PerformClick()
+               f.otherNameT.Text = "東邦薬品"
+               ' 打った Enter と同じく文字のメッセージで送る（テキストボックスが改行を入れるところまで通る）
+               Dim msg = Message.Create(f.otherFuriganaT.Handle, &H102, New IntPtr(13), IntPtr.Zero)
+               f.otherFuriganaT.GetType().GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.otherFuriganaT, {msg})
+               f.otherFuriganaT.AppendText("ﾄｳﾎｳﾔｸﾋﾝ")
+               Enter(f.otherDivisionCO, "2")
+               Pick(f.otherPayCO, "2-掛")
+               f.okB.PerformClick()
+               f.closeB.PerformClick()
+           End Sub)
+        Ui(Sub()
+               m.enterB.PerformClick()
+               m.startB.PerformClick()
+               Key(m, "mainOtherCO0_KeyPress", m.mainOtherCO0, "ﾄｳﾎｳ")
+               Assert.Equal("東邦薬品", m.mainOtherCO0.Text)
+           End Sub)
+    End Sub
+
     ' O2：郵便番号で Enter を押すと住所が入る。無い番号はそう知らせる
     <Fact>
     Public Sub PartnerAddressFromPostalCode()
