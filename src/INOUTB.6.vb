@@ -185,7 +185,7 @@ Partial Module InOutB
 
             Itmp = comOA.ExecuteNonQuery()
 
-            comOA.CommandText = "SELECT MAX(OU_ID) AS max_ID FROM outs"
+            comOA.CommandText = "SELECT @@IDENTITY AS max_ID"
             DBReadOA = comOA.ExecuteReader
 
             While DBReadOA.Read

@@ -231,6 +231,7 @@ Namespace Global.System.Data.OleDb
             "|\bright\$?\s*\((?<ra>[^()']*)\)\s*(?<op>=|<>)\s*(?<rn>\d+)\b" &
             "|\b(?<f>left|right)\$?\s*\(" &
             "|\bDISTINCTROW\s+" &
+            "|@@IDENTITY\b" &
             "|^\s*SELECT\s+TOP\s+(?<top>\d+)\s+",
             RegexOptions.IgnoreCase)
         Private Shared ReadOnly DateText As New Regex("^\d{1,4}/\d{1,2}/\d{1,4}( \d{1,2}:\d{2}(:\d{2})?( ?[AP]M)?)?$", RegexOptions.IgnoreCase)
@@ -264,6 +265,9 @@ Namespace Global.System.Data.OleDb
                     ElseIf m.Groups("top").Success Then
                         Slimit = " LIMIT " & m.Groups("top").Value
                         Return "SELECT "
+                    ElseIf m.Value.ToUpperInvariant() = "@@IDENTITY" Then
+                        ' 同じ接続で最後に追加した行の ID
+                        Return "last_insert_rowid()"
                     ElseIf m.Value = "--" Then
                         Return "- -"
                     End If
