@@ -24,7 +24,7 @@ Partial Module InOutB
         ' characters and field 22 (the amount paid) is at least 1.
         If Len(Sdispose(4, SHdata)) < 2 Or Val(Sdispose(22, SHdata)) < 1 Then Exit Sub
         Try
-            F_yaku_tanka = CSng(Val(Sdispose(20, SHdata)) * 10 + 0.1) / 10  '仕入値st=仕入原価
+            F_yaku_tanka = CSng(Int(Val(Sdispose(20, SHdata)) * 10 + 0.1)) / 10  '仕入値st=仕入原価
 
             I_kaiin_num = CInt(Val(Sdispose(21, SHdata)))      '数量
             I_kaiin_pay = CInt(Val(Sdispose(22, SHdata)))  '支払額kBB=仕入金額（税込）
@@ -41,6 +41,8 @@ Partial Module InOutB
                         Case 3
                             '使用無し
                             Exit Sub
+                        Case Else
+                            Exit Sub
                     End Select
                 Case 3
                     Select Case SHdevi
@@ -50,6 +52,8 @@ Partial Module InOutB
                             S_tor = "現金"
                         Case 3
                             S_tor = "返品のみ"
+                        Case Else
+                            Exit Sub
                     End Select
             End Select
             T_cmd.Connection = T_cn
@@ -285,8 +289,8 @@ Partial Module InOutB
         EN1_sql = ""
         EN1_cmd.Connection = st_edio1_CON
 
-        ' Widens the range to whole days, from 00:00:01 on the first day to 23:59:59 on the last.
-        Ddate1 = CDate(Format(Ddate1, "yyyy/MM/dd") & " 00:00:01")
+        ' Widens the range to whole days, from 00:00:00 on the first day to 23:59:59 on the last.
+        Ddate1 = CDate(Format(Ddate1, "yyyy/MM/dd") & " 00:00:00")
         Ddate2 = CDate(Format(Ddate2, "yyyy/MM/dd") & " 23:59:59")
         '配列０が最後に繋げるソート事項項目、１はその他条件項目
         Select Case Iflug3
