@@ -82,7 +82,7 @@ Partial Module InOutB
             '仕入取消
             STRETsuu = -(stock1)
             If Len(sWHERE1) > 0 Then
-                st_seadio1_CMD.CommandText = "SELECT END_ID,END_gross FROM enterDrs WHERE END_dr_ID=" & Idr_ID & " AND END_gross>0" & " AND" & sWHERE1 & " ORDER BY END_period ASC,END_ID ASC"
+                st_seadio1_CMD.CommandText = "SELECT END_ID,END_gross FROM enters,enterDrs WHERE EN_ID=END_en_ID AND END_dr_ID=" & Idr_ID & " AND END_gross>0" & " AND" & sWHERE1 & " ORDER BY END_period ASC,END_ID ASC"
             Else
                 st_seadio1_CMD.CommandText = "SELECT END_ID,END_gross FROM enterDrs WHERE END_dr_ID=" & Idr_ID & " AND END_gross>0" & " ORDER BY END_period ASC,END_ID ASC"
             End If
@@ -216,7 +216,7 @@ Partial Module InOutB
             ' For SHflug 3, the amount deducted is DEsuu unchanged.
             If Len(sWHERE1) > 0 Then
                 If Len(sWHERE1) > 0 And Len(sWHERE(0)) = 0 Then
-                    st_seadio1_CMD.CommandText = "SELECT END_ID,END_gross FROM enterDrs WHERE " & sWHERE1
+                    st_seadio1_CMD.CommandText = "SELECT END_ID,END_gross FROM enterDrs WHERE END_dr_ID=" & Idr_ID & " AND END_gross>0" & " AND" & sWHERE1 & " ORDER BY END_period ASC,END_ID ASC"
                 Else
                     ' 2011/12/01　変更
                     If Len(sWHERE1) > 0 Then
