@@ -194,7 +194,7 @@ Partial Module InOutB
             End If
 
             If Len(Swork) > 0 And Len(Sdata) > 0 Then
-                Swork = Swork & " AND" & Sdata
+                Swork = Swork & " AND " & Sdata
             ElseIf Len(Sdata) > 0 Then
                 Swork = Swork & " " & Sdata
             Else
@@ -302,7 +302,6 @@ L0:
             ManagCommand.Connection = ManagConnection
 
             '特定の項目(=Sot_name)の貸付金額を取得
-            ManagConnection = OpenNewManagCON()
             ManagCommand.CommandText = "SELECT OT_loan FROM others WHERE OT_name=?"
             ManagCommand.Parameters.AddWithValue("?", Sot_name)
             ManagReader = ManagCommand.ExecuteReader
@@ -326,6 +325,7 @@ L0:
             lngRes = ManagCommand.ExecuteNonQuery()
 
         Catch ex As Exception
+            Lcounta = Lotherloan
             If Bmsgbox = True Then MessageBox.Show(ex.Message)
         Finally
             If Not ManagCommand Is Nothing Then
@@ -371,7 +371,6 @@ L0:
             ManagCommand.Connection = ManagConnection
 
             '特定の項目(=Sde_name)の金額を取得
-            ManagConnection = OpenNewManagCON()
             ManagCommand.CommandText = "SELECT " & Sdb & " FROM deals " & "WHERE " & "DE_name" & "=?"
             ManagCommand.Parameters.AddWithValue("?", Sde_name)
             ManagReader = ManagCommand.ExecuteReader
@@ -396,6 +395,7 @@ L0:
             lngRes = ManagCommand.ExecuteNonQuery()
 
         Catch ex As Exception
+            Lcounta = Ldeposit
             If Bmsgbox = True Then MessageBox.Show(ex.Message)
         Finally
             If Not ManagCommand Is Nothing Then
