@@ -170,6 +170,8 @@ Partial Module InOutB
         Sdrug_keika = ""
         Sdrug_data = ""
         Sdrug_regi = ""
+        Sdrug_standard = ""
+        Idrug_flug = 0
         ' A cleared drug counts as adopted, so a new record starts as adopted unless a reader sets
         ' DR_adopt.
         Bdrug_adopt = True
@@ -342,7 +344,7 @@ Partial Module InOutB
             Lst_ID = yrREA.Item("ST_ID")
             Lst_drID = ValCheck(yrREA.Item("ST_dr_ID"))
             DEst_regula = ValCheck(yrREA.Item("ST_regulations"))
-            DEst_num = ValCheck(CSng(yrREA.Item("ST_number")))
+            DEst_num = CSng(ValCheck(yrREA.Item("ST_number")))
             Dst_date = DateCheck(yrREA.Item("ST_date"))
             DEst_last = ValCheck(yrREA.Item("ST_lastNumber"))
             DEst_now = ValCheck(yrREA.Item("ST_nowNumber"))
@@ -396,6 +398,8 @@ Partial Module InOutB
                     End If
                     dr = cm.ExecuteReader
                     ReseSetInOut(dr)
+                ElseIf lcut = 0 And Len(Sdata) > 0 And Bmsg Then
+                    MsgBox(Sdata & " が、データベースに見あたりません。")
                 End If
             Else
                 If Len(Sdata) > 0 And Bmsg Then
@@ -482,6 +486,9 @@ Partial Module InOutB
                     dr = cm.ExecuteReader
                     HotSetInOut(dr)
                 End If
+                If lcut = 0 And Len(Sdata) > 0 And Bmsg Then
+                    MsgBox(Sdata & " が、データベースに見あたりません。")
+                End If
             Else
                 If Len(Sdata) > 0 And Bmsg Then
                     MsgBox(Sdata & " が、データベースに見あたりません。")
@@ -509,6 +516,7 @@ Partial Module InOutB
     ''' </summary>
     Public Function OtherData1InOut(ByRef st_od1ioCON As OleDb.OleDbConnection, ByVal Sdata As String, ByVal Bname As Boolean) As Integer
         Dim cm As New OleDb.OleDbCommand
+        Dim dr As OleDb.OleDbDataReader = Nothing
         Dim lcut As Integer
 
         Try
@@ -521,7 +529,7 @@ Partial Module InOutB
                 ' ID 12, and text with no leading digits queries ID 0.
                 cm.CommandText = "SELECT COUNT(*) as Cut FROM others WHERE OT_ID =" & Val(Sdata)
             End If
-            Dim dr As OleDb.OleDbDataReader = cm.ExecuteReader
+            dr = cm.ExecuteReader
             If dr.HasRows Then
                 While dr.Read
                     lcut = dr.Item("Cut")
@@ -548,7 +556,11 @@ Partial Module InOutB
                 End If
             End If
         Catch ioex As Exception
+            MessageBox.Show(ioex.Message)
         Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then
+                dr.Close()
+            End If
             If cm IsNot Nothing Then
                 cm.Dispose()
             End If
