@@ -97,8 +97,8 @@ Partial Module IndicateB
                     backBrush = New SolidBrush(DGcellBackColor)
                 Else
                     '前景色、背景色の初期化
-                    foreBrush = New SolidBrush(Color.Black)
-                    backBrush = New SolidBrush(Color.White)
+                    foreBrush = Brushes.Black
+                    backBrush = Brushes.White
 
                 End If
 
@@ -107,6 +107,11 @@ Partial Module IndicateB
             ' When no row list has been set, the brushes passed in are used unchanged, so the
             ' grid's own colours apply.
             MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
+
+            If My_Flg = True Then
+                foreBrush.Dispose()
+                backBrush.Dispose()
+            End If
 
         End Sub
 
