@@ -72,7 +72,7 @@ Partial Module IndicateB
         If Len(Sc(2) & Sc(1)) > 0 Then
             ' With ID lookup only packings is read, so layout 5 is forced because it reads only
             ' PA_ columns.
-            If Iflug = 2 Then       'ID指定 ※結合しない
+            If Iflug = 2 And Iflug2 = 5 Then       'ID指定 ※結合しない
                 Iflug3 = 5  'JAN表示
                 Scom.CommandText = "SELECT * FROM packings WHERE " & Sc(2)
             Else
@@ -210,9 +210,9 @@ Sdr_file:
         objCO.Items.Clear()
 
         Try
+            objCO.BeginUpdate()                             'コンボボックスの更新を中断する
             Sdr = Scom.ExecuteReader
             objCO.Visible = False                         '一覧をとり出す間は非表示にする
-            objCO.BeginUpdate()                             'コンボボックスの更新を中断する
             Select Case Iflug3
                 Case 1                                      '医薬品コードと医薬品名のみを表示
                     If FormLoad("progressF") = False Then
@@ -279,6 +279,7 @@ Sdr_file:
             GoTo 2
 
         Catch ex As Exception
+            objCO.EndUpdate()                               '中断していたコンボを動かす
             MessageBox.Show(ex.Message)
             GoTo 2
 
@@ -374,6 +375,7 @@ Sdr_file:
         End If
 
         Try
+            objCO.BeginUpdate()                             'コンボボックスの更新を中断する
             ' Unlike the other two methods, this one opens the connection itself when it is not
             ' already open.
             If Not re_drcsiCON Is Nothing Then
@@ -387,7 +389,6 @@ Sdr_file:
             ' previous items in place.
             objCO.Items.Clear()
             objCO.Visible = False                         '一覧をとり出す間は非表示にする
-            objCO.BeginUpdate()                             'コンボボックスの更新を中断する
             ' With Iflug 6 each record adds two items, a name line then a price line. Record k's
             ' name is at index 2k.
             If Iflug = 6 Then            '仮薬価算出
@@ -395,7 +396,7 @@ Sdr_file:
                     objCO.Items.Add(StrCheck(Sdr.Item("R_name")))
                     ' The marked price line is chosen when the sixth character of R_data has a
                     ' numeric value above 0.
-                    If Val(Mid(Sdr.Item("R_data"), 6, 1)) > 0 Then
+                    If Val(Mid(StrCheck(Sdr.Item("R_data")), 6, 1)) > 0 Then
                         objCO.Items.Add("　　　　　　　　　" & StrR(Sdr.Item("R_yakka"), 10) & "　後　")
                     Else
                         objCO.Items.Add("　　　　　　　　　" & StrR(Sdr.Item("R_yakka"), 10) & "　　　")
@@ -409,6 +410,7 @@ Sdr_file:
             objCO.EndUpdate()                               '中断していたコンボを動かす
             GoTo mess_file
         Catch ex As Exception
+            objCO.EndUpdate()                               '中断していたコンボを動かす
             MessageBox.Show(ex.Message)
             GoTo mess_file
         Finally
