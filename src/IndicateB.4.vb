@@ -5,8 +5,8 @@ Imports System.Data.OleDb
 Partial Module IndicateB
     ''' <summary>
     ''' Builds one SELECT over drugs from the flag arguments, then either fills objCO with drug
-    ''' names or hands the open reader back through REA. Only the code, reading or name search text
-    ''' is bound as a parameter; stock, date and supplier values are written into the SQL text.
+    ''' names or hands the open reader back through REA. The code, reading or name search text and
+    ''' the date are bound as parameters; stock and supplier values are written into the SQL text.
     ''' </summary>
     Public Sub DrugSQLSetIndi(ByRef st_dsqlssiCON As OleDbConnection, ByVal objCO As System.Windows.Forms.ComboBox, ByVal Bflug As Boolean, _
                               ByVal Bflug2 As Boolean, ByVal Bflug4 As Boolean, _
@@ -90,8 +90,8 @@ Partial Module IndicateB
                 PGsqlwhere(3) = ""
             Case 2
                 If Bflug4 Then
-                    ' OleDb binds parameters by position. This is the only fragment that uses "?",
-                    ' so a single parameter is added later, and only when this slot is filled.
+                    ' OleDb binds parameters by position. The date fragment precedes this one in the
+                    ' WHERE text, so its parameter is added first; each only when its slot is filled.
                     PGsqlwhere(3) = " instr(DR_ID,?)>0"
                 Else
                     ' The compared length follows the search text, and DR_ID must have that same
@@ -141,11 +141,9 @@ Partial Module IndicateB
             Case 1                    '指定なし      1
                 PGsqlwhere(5) = ""
             Case 2                    '先           2
-                PGsqlwhere(5) = " ST_date<" & _
-                                Ddate
+                PGsqlwhere(5) = " ST_date<?"
             Case 3                        '後           3
-                PGsqlwhere(5) = " ST_date>=" & _
-                                Ddate
+                PGsqlwhere(5) = " ST_date>=?"
         End Select
 
         '仕入・入荷日付選択
@@ -217,6 +215,9 @@ Partial Module IndicateB
         BDcom1 = New OleDbCommand
 
         BDcom1.Connection = st_dsqlssiCON
+        If Len(PGsqlwhere(5)) > 0 Then
+            BDcom1.Parameters.AddWithValue("@Ddate", Ddate)
+        End If
         If Len(PGsqlwhere(3)) > 0 Then
             ' If(Sdata, "") binds an empty string instead of Nothing when no search text is given.
             BDcom1.Parameters.AddWithValue("@Sdata", If(Sdata, ""))
@@ -398,13 +399,13 @@ Partial Module IndicateB
                 ' No restarts at 1 for the first row of the range, whatever Irow1 is.
                 For ICci = Irow1 To Irow2
                     SHcount2 = SHcount2 + 1
-                    ObjDGV.Item(0, ICci).Value = CStr(SHcount2)
-                    ObjDGV.Item(1, ICci).Value = Sdispose(2, ICci)
-                    ObjDGV.Item(2, ICci).Value = Sdispose(14, ICci)
-                    ObjDGV.Item(3, ICci).Value = Sdispose(16, ICci)
-                    ObjDGV.Item(4, ICci).Value = Sdispose(13, ICci)
+                    ObjDGV.Item(0, ICci - Irow1).Value = CStr(SHcount2)
+                    ObjDGV.Item(1, ICci - Irow1).Value = Sdispose(2, ICci)
+                    ObjDGV.Item(2, ICci - Irow1).Value = Sdispose(14, ICci)
+                    ObjDGV.Item(3, ICci - Irow1).Value = Sdispose(16, ICci)
+                    ObjDGV.Item(4, ICci - Irow1).Value = Sdispose(13, ICci)
                     ' Quantity comes from index 21, and the 備考 column is left empty.
-                    ObjDGV.Item(5, ICci).Value = Sdispose(21, ICci)
+                    ObjDGV.Item(5, ICci - Irow1).Value = Sdispose(21, ICci)
                 Next ICci
 
 
@@ -466,13 +467,13 @@ Partial Module IndicateB
                 ' text.
                 For ICci = Irow1 To Irow2
                     SHcount2 = SHcount2 + 1
-                    ObjDGV.Item(0, ICci).Value = CStr(SHcount2)
-                    ObjDGV.Item(1, ICci).Value = Sdispose(2, ICci)
-                    ObjDGV.Item(2, ICci).Value = Sdispose(14, ICci)
-                    ObjDGV.Item(3, ICci).Value = Sdispose(16, ICci)
-                    ObjDGV.Item(4, ICci).Value = Sdispose(13, ICci)
-                    ObjDGV.Item(5, ICci).Value = Sdispose(20, ICci)
-                    ObjDGV.Item(6, ICci).Value = Sdispose(21, ICci) & " " & _
+                    ObjDGV.Item(0, ICci - Irow1).Value = CStr(SHcount2)
+                    ObjDGV.Item(1, ICci - Irow1).Value = Sdispose(2, ICci)
+                    ObjDGV.Item(2, ICci - Irow1).Value = Sdispose(14, ICci)
+                    ObjDGV.Item(3, ICci - Irow1).Value = Sdispose(16, ICci)
+                    ObjDGV.Item(4, ICci - Irow1).Value = Sdispose(13, ICci)
+                    ObjDGV.Item(5, ICci - Irow1).Value = Sdispose(20, ICci)
+                    ObjDGV.Item(6, ICci - Irow1).Value = Sdispose(21, ICci) & " " & _
                                                  InvTaniFunc(Sdispose(5, ICci))
                     If SHflug = 2 Then
                         ' The amount rounds price × quantity half up, so 12.5 × 3 = 37.5 becomes
@@ -480,16 +481,16 @@ Partial Module IndicateB
                         ' text counts as 0.
                         intArray(0) = Int(Val(Sdispose(20, ICci)) * _
                                           Val(Sdispose(21, ICci)) + 0.5)
-                        ObjDGV.Item(7, ICci).Value = CStr(intArray(0))
+                        ObjDGV.Item(7, ICci - Irow1).Value = CStr(intArray(0))
                         ' Tax is how far index 22 exceeds the rounded amount, and it is never
                         ' negative. For example, index 22 "41" with amount 38 gives 3, while "30"
                         ' gives 0.
                         If Val(Sdispose(22, ICci)) <= intArray(0) Then
                             intArray(1) = 0
-                            ObjDGV.Item(8, ICci).Value = CStr(intArray(1))
+                            ObjDGV.Item(8, ICci - Irow1).Value = CStr(intArray(1))
                         Else
                             intArray(1) = Val(Sdispose(22, ICci)) - intArray(0)
-                            ObjDGV.Item(8, ICci).Value = CStr(intArray(1))
+                            ObjDGV.Item(8, ICci - Irow1).Value = CStr(intArray(1))
                         End If
                     End If
                 Next ICci
@@ -615,31 +616,31 @@ Partial Module IndicateB
 
             For ICci = Irow1 To Irow2
                 SHcount2 = SHcount2 + 1
-                ObjDGV.Item(0, ICci).Value = CStr(SHcount2)
+                ObjDGV.Item(0, ICci - Irow1).Value = CStr(SHcount2)
                 ' The form goes in brackets after the name, giving "name (form)".
-                ObjDGV.Item(1, ICci).Value = Sdispose(2, ICci) & _
+                ObjDGV.Item(1, ICci - Irow1).Value = Sdispose(2, ICci) & _
                                              " (" & Sdispose(14, ICci) & ")"
-                ObjDGV.Item(2, ICci).Value = Sdispose(16, ICci) & " " & _
+                ObjDGV.Item(2, ICci - Irow1).Value = Sdispose(16, ICci) & " " & _
                                              InvTaniFunc(Sdispose(5, ICci))
-                ObjDGV.Item(3, ICci).Value = Sdispose(13, ICci)
-                ObjDGV.Item(4, ICci).Value = Sdispose(20, ICci)
-                ObjDGV.Item(5, ICci).Value = Sdispose(21, ICci)
+                ObjDGV.Item(3, ICci - Irow1).Value = Sdispose(13, ICci)
+                ObjDGV.Item(4, ICci - Irow1).Value = Sdispose(20, ICci)
+                ObjDGV.Item(5, ICci - Irow1).Value = Sdispose(21, ICci)
                 ' The amount rounds price × quantity half up, so 12.5 × 3 = 37.5 becomes 38;
                 ' non-numeric text counts as 0.
                 intArray(0) = Int(Val(Sdispose(20, ICci)) * _
                                   Val(Sdispose(21, ICci)) + 0.5)
-                ObjDGV.Item(6, ICci).Value = CStr(intArray(0))
+                ObjDGV.Item(6, ICci - Irow1).Value = CStr(intArray(0))
                 ' Tax is index 22 minus the amount, with 0 when index 22 does not exceed it. For
                 ' example, 41 and 38 give 3.
                 If Val(Sdispose(22, ICci)) <= intArray(0) Then
                     intArray(1) = 0
-                    ObjDGV.Item(7, ICci).Value = CStr(intArray(1))
+                    ObjDGV.Item(7, ICci - Irow1).Value = CStr(intArray(1))
                 Else
                     intArray(1) = Val(Sdispose(22, ICci)) - intArray(0)
-                    ObjDGV.Item(7, ICci).Value = CStr(intArray(1))
+                    ObjDGV.Item(7, ICci - Irow1).Value = CStr(intArray(1))
                 End If
                 ' 税込金額 shows index 22 exactly as stored, not the computed amount plus tax.
-                ObjDGV.Item(8, ICci).Value = Sdispose(22, ICci)
+                ObjDGV.Item(8, ICci - Irow1).Value = Sdispose(22, ICci)
             Next ICci
 
             For ICci = 0 To .ColumnCount - 1
@@ -758,29 +759,29 @@ Partial Module IndicateB
 
             For ICci = Irow1 To Irow2
                 SHcount2 = SHcount2 + 1
-                ObjDGV.Item(0, ICci).Value = CStr(SHcount2)
-                ObjDGV.Item(1, ICci).Value = Sdispose(2, ICci) & _
+                ObjDGV.Item(0, ICci - Irow1).Value = CStr(SHcount2)
+                ObjDGV.Item(1, ICci - Irow1).Value = Sdispose(2, ICci) & _
                                              " (" & Sdispose(14, ICci) & ")"
-                ObjDGV.Item(2, ICci).Value = Sdispose(16, ICci) & " " & _
+                ObjDGV.Item(2, ICci - Irow1).Value = Sdispose(16, ICci) & " " & _
                                              InvTaniFunc(Sdispose(5, ICci))
-                ObjDGV.Item(3, ICci).Value = Sdispose(13, ICci)
-                ObjDGV.Item(4, ICci).Value = Sdispose(20, ICci)
-                ObjDGV.Item(5, ICci).Value = Sdispose(21, ICci)
+                ObjDGV.Item(3, ICci - Irow1).Value = Sdispose(13, ICci)
+                ObjDGV.Item(4, ICci - Irow1).Value = Sdispose(20, ICci)
+                ObjDGV.Item(5, ICci - Irow1).Value = Sdispose(21, ICci)
                 ' The amount rounds price × quantity half up, so 12.5 × 3 = 37.5 becomes 38;
                 ' non-numeric text counts as 0.
                 intArray(0) = Int(Val(Sdispose(20, ICci)) * _
                                   Val(Sdispose(21, ICci)) + 0.5)
-                ObjDGV.Item(6, ICci).Value = CStr(intArray(0))
+                ObjDGV.Item(6, ICci - Irow1).Value = CStr(intArray(0))
                 ' Tax is index 22 minus the amount, with 0 when index 22 does not exceed it.
                 If Val(Sdispose(22, ICci)) <= intArray(0) Then
                     intArray(1) = 0
-                    ObjDGV.Item(7, ICci).Value = CStr(intArray(1))
+                    ObjDGV.Item(7, ICci - Irow1).Value = CStr(intArray(1))
                 Else
                     intArray(1) = Val(Sdispose(22, ICci)) - intArray(0)
-                    ObjDGV.Item(7, ICci).Value = CStr(intArray(1))
+                    ObjDGV.Item(7, ICci - Irow1).Value = CStr(intArray(1))
                 End If
                 ' 税込金額 shows index 22 exactly as stored, not the computed amount plus tax.
-                ObjDGV.Item(8, ICci).Value = Sdispose(22, ICci)
+                ObjDGV.Item(8, ICci - Irow1).Value = Sdispose(22, ICci)
             Next ICci
 
             For ICci = 0 To .ColumnCount - 1
@@ -848,27 +849,27 @@ Partial Module IndicateB
 
             For ICci = Irow1 To Irow2
                 SHcount2 = SHcount2 + 1
-                ObjDGV.Item(0, ICci).Value = CStr(SHcount2)
-                ObjDGV.Item(1, ICci).Value = Sdispose(2, ICci) & _
+                ObjDGV.Item(0, ICci - Irow1).Value = CStr(SHcount2)
+                ObjDGV.Item(1, ICci - Irow1).Value = Sdispose(2, ICci) & _
                                              " (" & Sdispose(14, ICci) & ")"
-                ObjDGV.Item(2, ICci).Value = Sdispose(16, ICci) & " " & _
+                ObjDGV.Item(2, ICci - Irow1).Value = Sdispose(16, ICci) & " " & _
                                              InvTaniFunc(Sdispose(5, ICci))
-                ObjDGV.Item(3, ICci).Value = Sdispose(13, ICci)
-                ObjDGV.Item(4, ICci).Value = Sdispose(18, ICci) & _
+                ObjDGV.Item(3, ICci - Irow1).Value = Sdispose(13, ICci)
+                ObjDGV.Item(4, ICci - Irow1).Value = Sdispose(18, ICci) & _
                                              " (" & Sdispose(19, ICci) & ")"
-                ObjDGV.Item(5, ICci).Value = Sdispose(20, ICci)
-                ObjDGV.Item(6, ICci).Value = Sdispose(21, ICci)
+                ObjDGV.Item(5, ICci - Irow1).Value = Sdispose(20, ICci)
+                ObjDGV.Item(6, ICci - Irow1).Value = Sdispose(21, ICci)
                 '金額・税額は納品書と同じ計算
                 intArray(0) = Int(Val(Sdispose(20, ICci)) * _
                                   Val(Sdispose(21, ICci)) + 0.5)
-                ObjDGV.Item(7, ICci).Value = CStr(intArray(0))
+                ObjDGV.Item(7, ICci - Irow1).Value = CStr(intArray(0))
                 If Val(Sdispose(22, ICci)) <= intArray(0) Then
                     intArray(1) = 0
                 Else
                     intArray(1) = Val(Sdispose(22, ICci)) - intArray(0)
                 End If
-                ObjDGV.Item(8, ICci).Value = CStr(intArray(1))
-                ObjDGV.Item(9, ICci).Value = Sdispose(22, ICci)
+                ObjDGV.Item(8, ICci - Irow1).Value = CStr(intArray(1))
+                ObjDGV.Item(9, ICci - Irow1).Value = Sdispose(22, ICci)
             Next ICci
 
             For ICci = 0 To .ColumnCount - 1
