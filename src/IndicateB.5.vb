@@ -150,9 +150,9 @@ Partial Module IndicateB
                             Case 1, 3, 4
                                 ' When the whole table fits, the loop ends with yyy1 one past the
                                 ' last data row, which is the spare row reserved for the total.
-                                If suu1 - 2 < yyy1 Then Exit For
+                                If suu1 - 2 <= yyy1 Then yyy1 = yyy1 + 1 : Exit For
                             Case 2
-                                If suu1 - 1 < yyy1 Then Exit For
+                                If suu1 - 2 < yyy1 Then Exit For
                         End Select
                         yyy1 = yyy1 + 1
                     Next
@@ -169,7 +169,7 @@ Partial Module IndicateB
                             For yyy2 = 0 To yyy1 - 1
                                 ' Only items at or below their target are coloured. The ratio is a
                                 ' percentage, e.g. stock 30 against target 120 gives 25.
-                                If Val(ObjDGV(6, yyy2).Value) <= Val(ObjDGV(5, yyy2).Value) Then
+                                If Val(ObjDGV(6, yyy2).Value) <= Val(ObjDGV(5, yyy2).Value) AndAlso Val(ObjDGV(5, yyy2).Value) <> 0 Then
                                     Dim SC As Short
                                     SC = CShort(Val(ObjDGV(6, yyy2).Value) / Val(ObjDGV(5, yyy2).Value) * 100)
                                     ' The bands are (SHretioColor(1), SHretioColor(2)] light cyan,
