@@ -41,7 +41,7 @@ ByRef yrTAB As DataTable)
         ' One command and one reader variable serve every row. The reader is replaced on each
         ' ExecuteReader and closed before the next one.
         Dim cmSaku As New System.Data.OleDb.OleDbCommand
-        Dim drSaku As System.Data.OleDb.OleDbDataReader
+        Dim drSaku As System.Data.OleDb.OleDbDataReader = Nothing
 
         'カウンタおよびデータを初期化
         SiGyou = 0
@@ -106,6 +106,7 @@ ByRef yrTAB As DataTable)
 
                 ' The connection is opened once before the loop and serves one packings lookup per
                 ' displayed row. It is closed only after the grid has been made visible again.
+                Try
                 If Not cnSaku Is Nothing Then
                     '接続が閉じているならば、
                     If cnSaku.State = ConnectionState.Closed Then
@@ -2042,6 +2043,10 @@ CStr(yrTAB.Rows(SiHiDuke).Item("OUD_amount"))
 
                 '---------------------------------------------------------
 
+                Finally
+                If Not drSaku Is Nothing AndAlso Not drSaku.IsClosed Then
+                    drSaku.Close()
+                End If
                 ' 表示完了
                 .Visible = True
                 'DB接続を閉じる
@@ -2052,6 +2057,7 @@ CStr(yrTAB.Rows(SiHiDuke).Item("OUD_amount"))
                         cnSaku.Close()
                     End If
                 End If
+                End Try
             End With
         End If
     End Sub
