@@ -144,12 +144,12 @@ Partial Module IndicateB
                             ' Columns with no field name are skipped and keep no value.
                             strTYmoto = StrCheck(yrTAB.Rows(n1)(strWf(0, n3)))
 
-                            ' Alignment is decided only from the first yrTAB row.
+                            ' Each column's alignment is decided from the first yrTAB row.
                             If n1 = 0 Then 'タイトル確認
                                 If IsNumeric(strTYmoto) Then
-                                    ObjDGV.Item(n3, n1).Style.Alignment = DataGridViewContentAlignment.MiddleRight
+                                    ObjDGV.Columns(n3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                                 Else
-                                    ObjDGV.Item(n3, n1).Style.Alignment = DataGridViewContentAlignment.MiddleLeft
+                                    ObjDGV.Columns(n3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                                 End If
                             End If
 
