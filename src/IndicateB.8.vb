@@ -331,7 +331,7 @@ Partial Module IndicateB
 
                     For i = 0 To zzcol - 1
                         Dim YYYMMDD As Date
-                        YYYMMDD = ObjDGV.Item(9, zzcol).Value
+                        YYYMMDD = CType(yrTAB.Rows.Item(i).Item("ST_date"), Date)
                         If YYYMMDD > datLast1y And YYYMMDD <= datLast6 Then
                             ObjDGV.Item(1, i).Style.BackColor = ColorTranslator.FromOle(RGB(128, 255, 255))
                             ObjDGV.Item(8, i).Style.BackColor = ColorTranslator.FromOle(RGB(128, 255, 255))
