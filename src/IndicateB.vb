@@ -422,13 +422,16 @@ Partial Module IndicateB
                             ' Discount rate is the share of the list-price amount not charged,
                             ' e.g. list amount 2000 and amount 1800 give (2000 - 1800) / 2000 *
                             ' 100 = 10.00.
-                            v2(3) = (v2(2) - Val(Sdispose(22, iI1))) / v2(2) * 100
+                            If v2(2) <> 0 Then
+                                v2(3) = (v2(2) - Val(Sdispose(22, iI1))) / v2(2) * 100
+                            Else
+                                v2(3) = 0
+                            End If
                             ObjDGV(16, iI1).Value = CSng(Format(v2(3), "##0.00")) '割引率
                             ' Bands: up to SIdiscountColor(0) red, then orange, yellow,
                             ' yellow-green and light cyan up to SIdiscountColor(4); the thresholds
-                            ' must ascend for the bands to hold. Above SIdiscountColor(4) no
-                            ' colour is set, so the cell keeps whatever back colour it already
-                            ' had.
+                            ' must ascend for the bands to hold. Above SIdiscountColor(4) the
+                            ' cell's own back colour is cleared, so it shows the default.
                             If v2(3) <= SIdiscountColor(0) Then '2019/01/24
                                 ObjDGV(16, iI1).Style.BackColor = Color.FromArgb(255, 255, 0, 0)
                             ElseIf v2(3) > SIdiscountColor(0) And v2(3) <= SIdiscountColor(1) Then
@@ -439,6 +442,8 @@ Partial Module IndicateB
                                 ObjDGV(16, iI1).Style.BackColor = Color.FromArgb(255, 128, 255, 0)
                             ElseIf v2(3) > SIdiscountColor(3) And v2(3) <= SIdiscountColor(4) Then
                                 ObjDGV(16, iI1).Style.BackColor = Color.FromArgb(255, 128, 255, 255)
+                            Else
+                                ObjDGV(16, iI1).Style.BackColor = Color.Empty
                             End If
                         Next iI1
                 End Select
