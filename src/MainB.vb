@@ -818,7 +818,7 @@ Module MainB
         IndexProp = New Index
         With IndexProp
             .Name = Sname
-            .IndexNulls = 1 ' Nullエントリを含めな
+            .IndexNulls = AllowNullsEnum.adIndexNullsIgnore ' Nullエントリを含めな
             ' いインデックス
             .Unique = Bunique
             .Columns.Append(Sname, DataTypeEnum.adVarWChar)
