@@ -264,7 +264,7 @@ Module PrintB
                 '1行に収まる文字列を算出
                 Ichar_suu = 1
                 ' The prefix grows one character at a time until it no longer fits, and the line
-                ' then takes one character fewer.
+                ' then takes one character fewer, but always at least one character.
                 MS = e.Graphics.MeasureString(Microsoft.VisualBasic.Left(Sdata, Ichar_suu), FontMozi)
                 SIline_haba = MS.Width
                 Do Until SIline_haba / DKisu_dpix > SIhaba
@@ -272,6 +272,7 @@ Module PrintB
                     MS = e.Graphics.MeasureString(Microsoft.VisualBasic.Left(Sdata, Ichar_suu), FontMozi)
                     SIline_haba = MS.Width
                 Loop
+                If Ichar_suu = 1 Then Ichar_suu = 2
                 '行単位の文字列を取得し、印字位置と次の行頭文字を保存
                 St_buff = Microsoft.VisualBasic.Left(Sdata, Ichar_suu - 1)
                 ' The rest starts at the first character that did not fit and becomes the next
@@ -323,18 +324,22 @@ Module PrintB
             ' and the first size whose width is strictly below Lwidth is returned.
             F = New Font("ＭＳ Ｐゴシック", Isize)
             MS = e.Graphics.MeasureString(Smozi, F)
+            F.Dispose()
             Imoziwidth = MS.Width
             If Imoziwidth > Lwidth Then
                 ' The loop uses the Isize parameter itself as its counter.
                 For Isize = Isize To 2 Step -1       '文字サイズが最小２になるまで繰り返す
                     F = New Font("ＭＳ Ｐゴシック", Isize)
                     MS = e.Graphics.MeasureString(Smozi, F)      '文字数表示
+                    F.Dispose()
                     Imoziwidth = MS.Width
                     If Imoziwidth < Lwidth Then
                         Return Isize
                     End If
                 Next
+                Return 2
             End If
+            Return Isize
         Catch ex As Exception
             ' Any exception returns size 5.
             Return 5
@@ -846,11 +851,13 @@ Module PrintB
                 End If
             Next J
         End With
+        Call DisposeGridTools(SColor, HColor, rowFont, LinePen, SHPen)
         PrintDataGridViewSetHirei = True
         Exit Function
         '描画処理中にエラーが発生した
 ErrorProc1:
         PrintDataGridViewSetHirei = False
+        Call DisposeGridTools(SColor, HColor, rowFont, LinePen, SHPen)
     End Function
     ''' <summary>
     ''' データグリッドビューを印字する
@@ -1230,11 +1237,13 @@ ErrorProc1:
         End With
         ' The result is the bottom Y of the last row handled, including the total row when one was
         ' drawn, or -1 on error.
+        Call DisposeGridTools(SColor, HColor, rowFont, LinePen, SHPen)
         PrintDataGridViewSetHireiY = SIgyoukankaku
         Exit Function
         '描画処理中にエラーが発生した
 ErrorProc1:
         PrintDataGridViewSetHireiY = -1
+        Call DisposeGridTools(SColor, HColor, rowFont, LinePen, SHPen)
     End Function
     ''' <summary>
     ''' データグリッドビューを印字する
@@ -1360,8 +1369,8 @@ ErrorProc1:
             For K = 0 To ColSUU - 1
                 ' The padding slot repeats the width of the previous grid column, so it needs K
                 ' above 0.
-                If K + Icol >= IendGX Then
-                    IlinesSum(K) = IlinesSum(K - 1) + (ObjDGV.Columns(K + Icol - 1).Width * SsumA(0))
+                If K - IstartCol + Icol >= IendGX Then
+                    IlinesSum(K) = IlinesSum(K - 1) + (ObjDGV.Columns(K - IstartCol + Icol - 1).Width * SsumA(0))
                     Exit For
                 Else
                     If K = 0 Then
@@ -1373,7 +1382,7 @@ ErrorProc1:
                             IlinesSum(K) = ObjDGV.Columns(K + Icol).Width * SsumA(0)
                         End If
                     Else
-                        IlinesSum(K) = IlinesSum(K - 1) + (ObjDGV.Columns(K + Icol).Width * SsumA(0))
+                        IlinesSum(K) = IlinesSum(K - 1) + (ObjDGV.Columns(K - IstartCol + Icol).Width * SsumA(0))
                     End If
                 End If
             Next K
@@ -1444,7 +1453,11 @@ ErrorProc1:
                     If ObjDGV.Columns(IcolObjDGV).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight Then
                         SIlftdummy = RightX(e, Sprint, DataFont, SsumA(2) + IlinesSum(I) + (SIline_width / 2) - SIpagedpi)  '印字行右端
                     Else
-                        SIlftdummy = SsumA(2) + IlinesSum(I) + 1 + (SIline_width / 2)
+                        If I = 0 Then
+                            SIlftdummy = SsumA(2) + 1 + (SIline_width / 2)
+                        Else
+                            SIlftdummy = SsumA(2) + IlinesSum(I - 1) + 1 + (SIline_width / 2)
+                        End If
                     End If
                     '印字
                     StopY = SIgyoukankaku - SItop_gyoufaiY + SIspace + SIline_width
@@ -1501,11 +1514,13 @@ ErrorProc1:
             End If
         End With
         ' Returns the bottom Y of the last row drawn, or -1 on error.
+        Call DisposeGridTools(SColor, HColor, rowFont, LinePen, SHPen)
         PrintDataGridViewSetHireiXY = SIgyoukankaku
         Exit Function
         '描画処理中にエラーが発生した
 ErrorProc1:
         PrintDataGridViewSetHireiXY = -1
+        Call DisposeGridTools(SColor, HColor, rowFont, LinePen, SHPen)
     End Function
     ''' <summary>
     ''' 文字列をセットしたフォントでIwidth以下に収まるFontを返す
@@ -1529,6 +1544,7 @@ ErrorProc1:
         Dim PrtFont As New PrintFontDel         '文字長変換
         Select Case Iflug
             Case 1
+                If Fnt IsNot Nothing Then Fnt.Dispose()
                 Fnt = New Font(Fname, Fsize)
             Case 2
                 RowsFontLen = New PrintFontLen(Sdata, Fname, Fsize, Iwidth)
@@ -1537,8 +1553,12 @@ ErrorProc1:
                 PrtFont = New PrintFontDel(Sdata, Fname, Fsize, Iwidth)
                 ' Sdata is ByRef, so the shortened text replaces the caller's string.
                 Sdata = PrtFont.ChDelString(e)
+                If Fnt IsNot Nothing Then Fnt.Dispose()
                 Fnt = New Font(Fname, Fsize)
         End Select
+    End Sub
+    Private Sub DisposeGridTools(ByVal B1 As Brush, ByVal B2 As Brush, ByVal F As Font, ByVal P1 As Pen, ByVal P2 As Pen)
+        B1.Dispose() : B2.Dispose() : F.Dispose() : P1.Dispose() : P2.Dispose()
     End Sub
     ''' <summary>
     ''' データグリッドビューを印字する
