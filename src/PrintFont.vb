@@ -82,6 +82,7 @@ Public Class PrintFontLen
             ' Ifont_size itself is lowered, so Font_size reports the shrunk size afterwards and a
             ' second call starts from it.
             Ifont_size = Ifont_size - 1
+            Sfont.Dispose()
             Sfont = New Font(Sfont_name, Ifont_size)
             SFre = e.Graphics.MeasureString(Smozi, Sfont)
             Length1 = SFre.Width
@@ -197,6 +198,7 @@ Public Class PrintFontDel
             Next
         End If
 
+        Sfont.Dispose()
         Return Smozi
     End Function
 #End Region 'メソッド
