@@ -189,8 +189,9 @@ Public Class establishAddF
         Dim w As New OpenFileDialog
         w.InitialDirectory = "c:\"
         w.Filter = "すべてのファイル (*.*)|*.*"
-        w.ShowDialog()
-        connectFileT.Text = w.FileName
+        If w.ShowDialog() = DialogResult.OK Then
+            connectFileT.Text = w.FileName
+        End If
     End Sub
 
     Private Sub connectFileT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles connectFileT.LostFocus
@@ -260,7 +261,7 @@ Public Class establishAddF
         Dim wResePoint, wResePointKai, wResePointRa As Integer
         Dim wReseOK As Integer = 0
         Dim retB As Boolean
-        Dim wReseCon, wHOT8con As OleDb.OleDbConnection
+        Dim wReseCon As OleDb.OleDbConnection = Nothing, wHOT8con As OleDb.OleDbConnection = Nothing
         Dim wSuuryou As Boolean = True
         Dim wRetSu1, wRetSu2 As Long
         Dim wProCount As Integer = 0
@@ -565,6 +566,11 @@ Public Class establishAddF
             End If
 
         Catch ex As Exception
+            If wHOT8con IsNot Nothing Then wHOT8con.Close()
+            If wReseCon IsNot Nothing Then wReseCon.Close()
+            If FormLoad("progressF") Then
+                progressF.Close()
+            End If
             MessageBox.Show(ex.Message)
         Finally
             Cursor.Current = Cursors.Default
@@ -575,8 +581,9 @@ Public Class establishAddF
 
     Private Sub fileOutT_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles fileOutT.DoubleClick
         Dim dlg As New FolderBrowserDialog
-        dlg.ShowDialog()
-        fileOutT.Text = dlg.SelectedPath
+        If dlg.ShowDialog() = DialogResult.OK Then
+            fileOutT.Text = dlg.SelectedPath
+        End If
     End Sub
 
     Private Sub fileOutT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles fileOutT.LostFocus
