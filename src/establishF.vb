@@ -308,6 +308,14 @@ Public Class establishF
             MsgBox("印刷長は、80mm以下にはできません。")
             haiT.Text = 80
         End If
+        If (Val(bunriT.Text) < 80) Then
+            MsgBox("印刷長は、80mm以下にはできません。")
+            bunriT.Text = 80
+        End If
+        If (Val(bunnoT.Text) < 80) Then
+            MsgBox("印刷長は、80mm以下にはできません。")
+            bunnoT.Text = 80
+        End If
         ' This is the inverse of the display: 8 becomes 0.08. Blank or non-numeric text reads as 0
         ' through Val.
         SItax = (Val(taxT.Text)) * 0.01      '"0.05"    / 100
