@@ -157,6 +157,15 @@ Module Usefle
         If Len(find) = 0 Then Return s
         Return Replace(s, find, StrCheck(repl), 1, -1, CompareMethod.Binary)
     End Function
+
+    'CSV の一項目。カンマ・引用符・改行を含むときは引用符で囲む
+    Public Function CsvField(ByVal v As Object) As String
+        Dim s As String = "" & v
+        If s.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & s.Replace("""", """""") & """"
+        End If
+        Return s
+    End Function
 #End Region
 
 #Region "日本語の文字"

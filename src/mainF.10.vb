@@ -32,8 +32,8 @@ Partial Public Class mainF
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim c As Short
-        Dim r As Short
+        Dim c As Integer
+        Dim r As Integer
         Dim fileID As Integer
         fileID = FileSystem.FreeFile()
         FileSystem.FileOpen(fileID, filename, OpenMode.Append)
@@ -44,9 +44,9 @@ Partial Public Class mainF
             cdata = ""
             For r = 0 To mainShowDGV.ColumnCount - 1
                 If (r = (mainShowDGV.ColumnCount - 1)) Then
-                    cdata &= mainShowDGV.Item(r, c).Value
+                    cdata &= CsvField(mainShowDGV.Item(r, c).Value)
                 Else
-                    cdata &= mainShowDGV.Item(r, c).Value & ","
+                    cdata &= CsvField(mainShowDGV.Item(r, c).Value) & ","
                 End If
             Next r
             FileSystem.PrintLine(fileID, cdata)
@@ -60,6 +60,7 @@ Partial Public Class mainF
 
 ERR_HANDLER:
         Cursor.Current = Cursors.Default
+        If fileID <> 0 Then FileSystem.FileClose(fileID)
         MessageBox.Show(ErrorToString(Err.Number))
 
     End Sub
@@ -266,8 +267,9 @@ ERR_HANDLER:
 
         tbl21 = Nothing
         ' Every path after this line reaches CloseNewStockCON at the end. An early exit added in
-        ' between would leave the connection open.
+        ' between still closes the connection in the Finally block.
         co2 = OpenNewStockCON()
+        Try
         choiceID = Val(Sdispose(26, IindiRow)) 'この場合は選択した行の帳簿ID（履歴の場合は帳簿ID+枝番ー8桁）
         Select Case SHmode
             Case 1  '注文
@@ -318,7 +320,9 @@ ERR_HANDLER:
             ' Stored only after the slip has been shown.
             Lhistory_choiceID = choiceID
         End If
+        Finally
         CloseNewStockCON(co2)
+        End Try
 
     End Sub
 
