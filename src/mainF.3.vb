@@ -9,6 +9,16 @@ Partial Public Class mainF
     Inherits System.Windows.Forms.Form
 
 #Region "初期設定"
+    Private M1Hold As System.Threading.Mutex
+
+    Private Sub mainF_MutexRelease(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If M1Hold IsNot Nothing Then
+            M1Hold.ReleaseMutex()
+            M1Hold.Close()
+            M1Hold = Nothing
+        End If
+    End Sub
+
     ''' <summary>
     ''' Runs once at start-up. Any runtime error jumps to ErrorProc, and several error numbers
     ''' resume at the next statement, so a later step can run even after an earlier one failed.
@@ -38,9 +48,11 @@ Partial Public Class mainF
         ' WaitOne(0) returns at once. It is False when another process already holds a mutex named
         ' after the product.
         If M1.WaitOne(0, False) = False Then
+            M1.Close()
             Application.Exit()
+        Else
+            M1Hold = M1
         End If
-        M1.Close()
 
         'ウィンドウのトップ、レフトを設定(こうしないとフォームが移動しない)
         Me.Top = 0
@@ -126,10 +138,12 @@ Partial Public Class mainF
 
             Fm = Me
             If OtherAddInOut(DBCON2, Fm, "調剤", "1ﾁｮｳｻﾞｲ", 1, "", "", "", "", "", Format(Now, "yyyy/MM/dd"), 0, True) = False Then
+                CloseNewStockCON(DBCON2)
                 Exit Sub
             End If
             Fm = Me
             If OtherAddInOut(DBCON2, Fm, "廃棄", "1ﾊｲｷ", 4, "", "", "", "", "", Format(Now, "yyyy/MM/dd"), 0, True) = False Then
+                CloseNewStockCON(DBCON2)
                 Exit Sub
             End If
 
