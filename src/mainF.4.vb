@@ -458,7 +458,10 @@ Partial Public Class mainF
         ' A negative SelectedIndex means the text was typed, not picked, so the text is searched
         ' for.
         If MainOtherCO.SelectedIndex < 0 Then
-            If SHmode = 0 Then Exit Sub
+            If SHmode = 0 Then
+                Call MainB.CloseNewStockCON(STcon)
+                Exit Sub
+            End If
             Str = Usefle.ChrCndA(Trim(MainOtherCO.Text) & "")
 
             If InitialB.SHotherSeekFlug = 2 Then
