@@ -15,7 +15,7 @@ Partial Public Class mainF
     Private Sub aa_ClickMainDrugCO(ByRef st_cmdcoCON As OleDb.OleDbConnection, ByRef me_cmdcoCON As OleDb.OleDbConnection, ByRef re_cmdcoCON As OleDb.OleDbConnection, ByRef objCO As System.Windows.Forms.ComboBox)
 
         '医薬品コンボボックスクリックの処理
-        On Error Resume Next
+        On Error GoTo ClickMainDrugCO_Err
         Dim Irow, Irow1 As Integer
 
         Dim Swhere As String
@@ -269,6 +269,9 @@ Partial Public Class mainF
 
         End If
 
+        Exit Sub
+ClickMainDrugCO_Err:
+        MsgBox("医薬品データの読み込み中にエラーが発生しました。" & vbCrLf & Err.Description)
     End Sub
     ''' <summary>
     ''' Fills lot, expiry, price and unit from the earliest-expiring entry with stock left, ties
