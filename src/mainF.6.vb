@@ -13,9 +13,8 @@ Partial Public Class mainF
     '---------------------------------------------------------------------------梱包コンボボックス
     Private Sub aa_ClickMainPackCO(ByRef stockCON As OleDbConnection, ByRef medisCON As OleDbConnection,
                                    ByRef objCO As ComboBox)
-        ' Any failing step here is skipped and the next line still runs, so lot, expiry, price and
-        ' unit can end up only partly filled.
-        On Error Resume Next
+        ' Any failing step here stops the handler and shows the error message.
+        On Error GoTo PackCOErr
         ' Only divisions 2 to 4 in mode 3 with continuing input treat the selection as a
         ' stock-entry row. Everything else uses its first field as a lookup key.
         If (SHdivi = 2 Or SHdivi = 3 Or SHdivi = 4) And SHcontinue > 0 And SHmode = 3 Then
@@ -96,6 +95,9 @@ Partial Public Class mainF
                 If mainRegulaT.Enabled = True Then mainRegulaT.Focus()
             End If
         End If
+        Exit Sub
+PackCOErr:
+        MsgBox(Err.Description)
     End Sub
 
     Private Sub mainPackCO_KeyDown(sender As Object, e As KeyEventArgs) Handles mainPackCO.KeyDown
