@@ -498,7 +498,7 @@ Partial Public Class mainF
         Scontent = Stitle
         ' The title font comes from PrintFontLen for this text and the box width, not from a fixed
         ' size.
-        Len = New PrintFontLen(Scontent, "ＭＳ Ｐゴシック", 10, CInt((SIendX - SItopX) * SIbairitu))
+        Len = New PrintFontLen(Scontent, "ＭＳ Ｐゴシック", 10, CInt(SIendX - SItopX))
         ObjContent = Len.ChSiseFont(e)
 
         SIcenterX = CenterX(e, Scontent, ObjContent, SItopX, SIendX)
