@@ -362,6 +362,7 @@ retry:                          '同一項目の数を超える場合の２回�
                                             If Not mread.IsClosed Then mread.Close()
                                             ' As above, picking a drug that is already in stock
                                             ' reopens the candidate list.
+                                            CloseNewMedisCON(mconnect)
                                             GoTo retry
                                         End If
                                     Loop
@@ -419,10 +420,10 @@ retry:                          '同一項目の数を超える場合の２回�
                 coms1.Dispose()
             End If
             If coms4 IsNot Nothing Then
-                coms1.Dispose()
+                coms4.Dispose()
             End If
             If coms5 IsNot Nothing Then
-                coms1.Dispose()
+                coms5.Dispose()
             End If
             If kcoms IsNot Nothing Then
                 kcoms.Dispose()
