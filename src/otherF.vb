@@ -431,7 +431,7 @@ aa_Load_otherF_Error:
             '１つのデータでも異なれば
             If Trim(otherNameT.Text) <> Sother_name Or Trim(otherFuriganaT.Text) <> Sother_furi Or CShort(Val(otherDivisionCO.Text)) <> Iother_divi Or Trim(otherTelT.Text) <> Sother_tel Or Trim(otherPostalT.Text) <> Sother_post Or Trim(otherAddT.Text) <> Sother_add Or Trim(otherMailT.Text) <> Sother_mail Or Trim(otherMemoT.Text) <> Sother_memo Or CShort(Val(otherPayCO.Text)) <> Iother_pay Then
 
-                If OtherUpdateInOut(st_uoCON, Trim(otherNameT.Text), Trim(otherFuriganaT.Text), Val(otherDivisionCO.Text), Trim(otherTelT.Text), Trim(otherPostalT.Text), Trim(otherAddT.Text), Trim(otherMailT.Text), otherMemoT.Text, Val(otherPayCO.Text)) = False Then
+                If OtherUpdateInOut(st_uoCON, Trim(otherNameT.Text), Trim(otherFuriganaT.Text), Val(otherDivisionCO.Text), Trim(otherTelT.Text), Trim(otherPostalT.Text), Trim(otherAddT.Text), Trim(otherMailT.Text), Trim(otherMemoT.Text), Val(otherPayCO.Text)) = False Then
                 Else
                     I_ot_continue = 0
                     aa_UpdateOk = True
@@ -1124,6 +1124,7 @@ okB_Click_Error:
         '「互換性のない型」の場合
         If Err.Number = 13 Then
             MsgBox("年月日が認識できません。", vbOKOnly)
+            CloseNewStockCON(stockCON)
             Exit Sub
         End If
 
@@ -1211,7 +1212,9 @@ okB_Click_Error:
         Other_ClearInOut()   'その他データを全てクリアする
 
         'その他のデータ
-        If OtherData1InOut(stockCON, objCO.SelectedItem, True) = 1 Then
+        Dim M_ret As Integer = 0
+        M_ret = OtherData1InOut(stockCON, objCO.SelectedItem, True)
+        If M_ret = 1 Then
 
             aa_OtherHyouzi()
 
