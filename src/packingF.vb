@@ -527,7 +527,7 @@ aa_Load_packingF_Error:
                 If Not Len(packCodeT.Text) > 0 Then
                 Else
                     KeyAscii = 0
-                    If I_pa_continue = 0 Or I_pa_inputFlug = 0 Then
+                    If I_pa_continue = 0 Or (I_pa_inputFlug = 0 And Imode <> 0) Then
                         packCodeT.Text = ""
                     Else
                         'コードがバーコードかチェックする
@@ -1069,6 +1069,7 @@ pa_ok_error:
             Case 13
 
                 MsgBox("年月日が認識できません。")
+                CloseNewStockCON(STB_con)
                 Exit Sub
             Case Else
 

@@ -297,6 +297,16 @@ Public Class MaintenanceTests
            End Sub)
         Assert.Null(Cell("Stock.mdb", "SELECT PA_ID FROM packings"))
         Shown("データを更新します。よろしいですか？", "データを削除します。よろしいですか？", "データを削除します。")
+        ' 開き直して追加をしないで修正するときも、JANコードの Enter で入れたコードが残る
+        Exec("INSERT INTO packings (PA_dr_ID,PA_jan,PA_company,PA_keitai,PA_tani_number,PA_sum_number,PA_registration) VALUES (1,'4987123000017','テスト製薬','PTP',10,100,'2024/01/05')")
+        f = Open(Of packingF)(m, m.DataPackM)
+        Ui(Sub()
+               Enter(f.packCO0, "テスト")
+               FKey(f, f.updateB)
+               Enter(f.packCodeT, "4987123000024")
+               Assert.Equal("4987123000024", f.packCodeT.Text)
+               f.Close()
+           End Sub)
     End Sub
 
     ' P2：MEDIS マスタから二つのパッケージを取り込む。一つめで無い医薬品が厚労省マスタから登録され、二つめは名前が出る
