@@ -42,7 +42,7 @@ Public Class synchroF
             synchroLI.BeginUpdate()
             synchroLI.Items.Clear()
             Do While synchroREA.Read
-                synchroLI.Items.Add(StrBL(StrCheck(synchroREA("DR_name")), 60) & "|" & StrBR(CStr(synchroREA("DR_yakka")), 10) & "|" & StrBL(StrCheck(synchroREA("DR_ID")), 12) & "|" & StrBL(StrCheck(synchroREA("DR_standard")), 15) & "|" & StrBL(StrCheck(synchroREA("DR_keikaDate")), 12))
+                synchroLI.Items.Add(StrBL(StrCheck(synchroREA("DR_name")), 60) & "|" & StrBR(CStr(ValCheck(synchroREA("DR_yakka"))), 10) & "|" & StrBL(StrCheck(synchroREA("DR_ID")), 12) & "|" & StrBL(StrCheck(synchroREA("DR_standard")), 15) & "|" & StrBL(StrCheck(synchroREA("DR_keikaDate")), 12))
             Loop
             synchroLI.EndUpdate()
         End If
