@@ -625,12 +625,12 @@ Module DisposeB
                                     SnewStockCMD.CommandText = "INSERT INTO outs (OU_co_ID,OU_date,OU_division,OU_recerve) VALUES (1,'" & _
                                                             Now() & "',1,'')"   '出庫発生伝票データ
                                     Ireader = SnewStockCMD.ExecuteNonQuery
-                                    ' The new header's ID is read back as the largest OU_ID, so
-                                    ' this must follow the insert on the same transaction with no
-                                    ' other outs insert between them. Later lines of the file
+                                    ' The new header's ID is read back as @@IDENTITY, so this
+                                    ' must follow the insert on the same connection with no
+                                    ' other insert between them. Later lines of the file
                                     ' reuse Lou_ID, giving one header with one outDrs row per
                                     ' booked line.
-                                    SnewStockCMD.CommandText = "SELECT MAX(OU_ID) AS max_ID FROM outs"
+                                    SnewStockCMD.CommandText = "SELECT @@IDENTITY AS max_ID"
                                     Drea = SnewStockCMD.ExecuteReader
                                     Do While Drea.Read
                                         Lou_ID = CInt(Drea("max_ID"))
@@ -1071,7 +1071,7 @@ Module DisposeB
                                 ElseIf SdataIO = 2 Then
                                     ' Runs only while nothing has been booked yet from this file.
                                     ' The header is keyed by Soder_key and its ID is read back as
-                                    ' MAX(OU_ID) on the same transaction.
+                                    ' @@IDENTITY on the same transaction.
                                     If Bout_log_ren = False Then    '帳票にデータを一度も入れていない
                                         SnewStockCMD.CommandText = "INSERT INTO outs (OU_co_ID,OU_date,OU_division,OU_recerve) VALUES (1,'" & _
                                                                 Now() & "',1,?)"
@@ -1079,7 +1079,7 @@ Module DisposeB
                                         SnewStockCMD.Parameters.AddWithValue("@OU_recerve", Soder_key)
                                         Ireader = SnewStockCMD.ExecuteNonQuery
                                         SnewStockCMD.Parameters.Clear()
-                                        SnewStockCMD.CommandText = "SELECT MAX(OU_ID) AS max_ID FROM outs"
+                                        SnewStockCMD.CommandText = "SELECT @@IDENTITY AS max_ID"
                                         Drea = SnewStockCMD.ExecuteReader
                                         Do While Drea.Read
                                             Lou_ID = CInt(Drea("max_ID"))

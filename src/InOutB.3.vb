@@ -664,9 +664,9 @@ Partial Module InOutB
                 & ",'')"
 
             Iret = oleCmd.ExecuteNonQuery()
-            ' The highest OR_ID is taken as the order just inserted. The drug lines below are tied
+            ' @@IDENTITY is taken as the order just inserted. The drug lines below are tied
             ' to it through ORD_or_ID.
-            oleCmd.CommandText = "SELECT MAX(OR_ID) AS max_ID FROM orders"
+            oleCmd.CommandText = "SELECT @@IDENTITY AS max_ID"
             yoleReader = oleCmd.ExecuteReader
 
             While yoleReader.Read = True

@@ -200,7 +200,7 @@ Partial Module InOutB
             Irecord = Crecord.ExecuteNonQuery()
 
             '入庫のみのnumber値の取得
-            Crecord.CommandText = "SELECT MAX(EN_ID) AS max_ID FROM enters"
+            Crecord.CommandText = "SELECT @@IDENTITY AS max_ID"
             rsSR = Crecord.ExecuteReader()
             While rsSR.Read()
                 Lmax_id = CInt(rsSR.Item("max_ID"))
