@@ -17,7 +17,7 @@ Partial Module InOutB
 
         comDR.Connection = st_dqddio1_CON
 
-        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:01"
+        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:00"
         Ddate2 = Format(Ddate2, "yyyy/MM/dd") & " 23:59:59"
 
         'Squerry(0):GROUP BY ORDER BY、Squerry(1):HAVING 、Squerry(2):WHERE_by_outnouhin 、Squerry(3):WHERE_by_stocks

@@ -222,7 +222,7 @@ Partial Module InOutB
         Dim YsortSD1() As String = {"", "", "", ""}
         Dim YwhereSD1 As String = ""
 
-        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:01"
+        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:00"
         Ddate2 = Format(Ddate2, "yyyy/MM/dd") & " 23:59:59"
 
         YcmdSD11.Connection = st_sd1ioCON

@@ -296,9 +296,9 @@ Partial Module InOutB
         Dim iCNT As Integer
         st_odio1_DA = New OleDb.OleDbDataAdapter
 
-        ' The range runs from 00:00:01 of the first day to 23:59:59 of the last. The text is
+        ' The range runs from 00:00:00 of the first day to 23:59:59 of the last. The text is
         ' converted back to Date implicitly under Option Strict Off.
-        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:01"
+        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:00"
         Ddate2 = Format(Ddate2, "yyyy/MM/dd") & " 23:59:59"
 
         ' Any other Iflug3 value leaves sORDER(0) unset, so no ORDER BY is added.
@@ -490,7 +490,7 @@ Partial Module InOutB
         Dim sWHERE(1) As String
         Dim iCNT As Integer
         st_odio1_DA = New OleDb.OleDbDataAdapter
-        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:01"
+        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:00"
         Ddate2 = Format(Ddate2, "yyyy/MM/dd") & " 23:59:59"
         ' When Bflug is set, the same day range is applied to receipt dates and shipment dates.
         If Bflug = True Then
