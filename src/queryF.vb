@@ -1628,17 +1628,17 @@ ERR_BOX:
             If sqlCH.Checked = True Or Bepi = True Then
                 For SHloopB = 0 To queryShowDGV.ColumnCount - 2
                     If SHloopB = queryShowDGV.ColumnCount - 2 Then
-                        Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value
+                        Sline = Sline & CsvField(queryShowDGV.Item(SHloopB, SHloopA).Value)
                     Else
-                        Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value & ","
+                        Sline = Sline & CsvField(queryShowDGV.Item(SHloopB, SHloopA).Value) & ","
                     End If
                 Next
             Else
                 For SHloopB = 1 To queryShowDGV.ColumnCount - 2
                     If SHloopB = queryShowDGV.ColumnCount - 2 Then
-                        Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value
+                        Sline = Sline & CsvField(queryShowDGV.Item(SHloopB, SHloopA).Value)
                     Else
-                        Sline = Sline & queryShowDGV.Item(SHloopB, SHloopA).Value & ","
+                        Sline = Sline & CsvField(queryShowDGV.Item(SHloopB, SHloopA).Value) & ","
                     End If
                 Next
             End If
@@ -1653,6 +1653,7 @@ ERR_BOX:
         Exit Sub
 ERR_BOX:
         Windows.Forms.Cursor.Current = Cursors.Default
+        If save_file <> 0 Then FileClose(save_file)
         Windows.Forms.MessageBox.Show(ErrorToString(Err.Number))
     End Sub
     Private Sub epiB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles epiB.Click
