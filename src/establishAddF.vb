@@ -261,7 +261,7 @@ Public Class establishAddF
         Dim wResePoint, wResePointKai, wResePointRa As Integer
         Dim wReseOK As Integer = 0
         Dim retB As Boolean
-        Dim wReseCon As OleDb.OleDbConnection = Nothing, wHOT8con As OleDb.OleDbConnection = Nothing
+        Dim wHOT8con As OleDb.OleDbConnection = Nothing, wReseCon As OleDb.OleDbConnection = Nothing
         Dim wSuuryou As Boolean = True
         Dim wRetSu1, wRetSu2 As Long
         Dim wProCount As Integer = 0
@@ -334,10 +334,10 @@ Public Class establishAddF
             progressF.indicateP.Left = 0 - progressF.baseP.Width
             progressF.memoL.Text = "しばらくお待ちください。"
 
-            wHOT8con = New OleDb.OleDbConnection '新しい接続文字列                
-            wHOT8con = OpenNewReseCON()
             wReseCon = New OleDb.OleDbConnection '新しい接続文字列                
-            wReseCon = OpenNewMedisCON()
+            wReseCon = OpenNewReseCON()
+            wHOT8con = New OleDb.OleDbConnection '新しい接続文字列                
+            wHOT8con = OpenNewMedisCON()
 
             ' This is the total number of cells, which drives the progress bar. With 6 columns and
             ' 10 rows it is 60, and at cell 30 the bar sits half of its width left of zero.
@@ -349,7 +349,7 @@ Public Class establishAddF
                     ' A cell counts as a claim code when it is exactly 9 numeric characters and
                     ' ReseDataInOut finds it. The hit is tallied per column, and the row's first
                     ' field is kept as a candidate identifier.
-                    If Len(wS(II3, JJ3)) = 9 And IsNumeric(wS(II3, JJ3)) AndAlso ReseDataInOut(wHOT8con, wS(II3, JJ3), False, False) > 0 Then
+                    If Len(wS(II3, JJ3)) = 9 And IsNumeric(wS(II3, JJ3)) AndAlso ReseDataInOut(wReseCon, wS(II3, JJ3), False, False) > 0 Then
                         wYomi(II3, 0) += 1
                         wRese(JJ3) = wS(0, JJ3)
                         wResePoint += 1
@@ -358,7 +358,7 @@ Public Class establishAddF
                     ' A cell counts as a YJ code when it is 12 characters long, its first 7 are
                     ' numeric and HotDataInOut finds it. wResePointKai totals these hits over all
                     ' columns.
-                    If Len(wS(II3, JJ3)) = 12 And IsNumeric(Microsoft.VisualBasic.Left(wS(II3, JJ3), 7)) AndAlso HotDataInOut(wReseCon, wS(II3, JJ3), 4, False) > 0 Then
+                    If Len(wS(II3, JJ3)) = 12 And IsNumeric(Microsoft.VisualBasic.Left(wS(II3, JJ3), 7)) AndAlso HotDataInOut(wHOT8con, wS(II3, JJ3), 4, False) > 0 Then
                         wYomi(II3, 1) += 1
                         wRese(JJ3) = wS(0, JJ3)
                         wResePointKai += 1
@@ -407,8 +407,8 @@ Public Class establishAddF
                 Next
             Next
 
-            CloseNewReseCON(wHOT8con)
-            CloseNewMedisCON(wReseCon)
+            CloseNewReseCON(wReseCon)
+            CloseNewMedisCON(wHOT8con)
             If FormLoad("progressF") Then
                 progressF.Close()
             End If
@@ -566,8 +566,8 @@ Public Class establishAddF
             End If
 
         Catch ex As Exception
-            If wHOT8con IsNot Nothing Then wHOT8con.Close()
             If wReseCon IsNot Nothing Then wReseCon.Close()
+            If wHOT8con IsNot Nothing Then wHOT8con.Close()
             If FormLoad("progressF") Then
                 progressF.Close()
             End If
