@@ -30,8 +30,8 @@ Partial Module InOutB
 
         ' Assigning these strings back to the Date parameters pins the times, so the period runs
         ' from 00:00:00 on Ddate1's day to 23:59:59 on Ddate2's day.
-        Ddate1 = CStr(Format(Ddate1, "yyyy/MM/dd")) & " 00:00:00"
-        Ddate2 = CStr(Format(Ddate2, "yyyy/MM/dd")) & " 23:59:59"
+        Ddate1 = Format(Ddate1, "yyyy/MM/dd") & " 00:00:00"
+        Ddate2 = Format(Ddate2, "yyyy/MM/dd") & " 23:59:59"
 
         ' Any Iflug3 other than 1 or 2 leaves Swhere_As(0) as Nothing, which concatenates as
         ' empty, so the rows come back unsorted.
