@@ -27,7 +27,7 @@ Partial Public Class mainF
         Dim ObjSyabrush As New SolidBrush(Color.FromArgb(255, 0, 0, 0))
 
         Dim SIpointX, SIpointY As Single
-        Dim Len As New PrintFontLen
+        Dim FontLen As New PrintFontLen
         Dim SIpaseY As Single
         Dim SIcenterX, SIcenterY As Single
         Dim Scontent As String = ""
@@ -348,7 +348,7 @@ Partial Public Class mainF
 
         Dim fm_font As Font
         Dim SIpointX, SIpointY As Single
-        Dim Len As New PrintFontLen
+        Dim FontLen As New PrintFontLen
 
         FontYomi(SIbairitu)
 
@@ -396,16 +396,16 @@ Partial Public Class mainF
         SItitleYoko = InitialB.SstoreAddress
         ' The width given for the address is 80 - SIpointX, so it is 70 when SItopX is 10. It
         ' depends on the left edge, not on SIendX.
-        Len = New PrintFontLen(SItitleYoko, "ＭＳ Ｐゴシック", 10, CInt(80 - SIpointX))
-        fm_font = Len.ChSiseFont(e)
+        FontLen = New PrintFontLen(SItitleYoko, "ＭＳ Ｐゴシック", 10, CInt(80 - SIpointX))
+        fm_font = FontLen.ChSiseFont(e)
         SIcenterX = (SIpointX + SIendX - 80) * SIbairitu
         SIcenterY = (SIpointY + 15.2) * SIbairitu
         g.DrawString(SItitleYoko, fm_font, ObjSyabrush, SIcenterX, SIcenterY)
         '****
         SItitleYoko = InitialB.SstoreName
         ' The name width follows the same rule: 68 - 10 = 58 when SItopX is 10.
-        Len = New PrintFontLen(SItitleYoko, "ＭＳ Ｐゴシック", 13, CInt(68 - SIpointX))
-        fm_font = Len.ChSiseFont(e)
+        FontLen = New PrintFontLen(SItitleYoko, "ＭＳ Ｐゴシック", 13, CInt(68 - SIpointX))
+        fm_font = FontLen.ChSiseFont(e)
         SIcenterX = (SIpointX + SIendX - 68) * SIbairitu
         SIcenterY = (SIpointY + 20) * SIbairitu
         g.DrawString(SItitleYoko, fm_font, ObjSyabrush, SIcenterX, SIcenterY)
@@ -452,7 +452,7 @@ Partial Public Class mainF
         Dim ObjSyabrush As New SolidBrush(Color.FromArgb(255, 0, 0, 0))
         Dim ObjPen1 As New Pen(Color.Black, 0.1 * SIbairitu)
 
-        Dim Len As New PrintFontLen
+        Dim FontLen As New PrintFontLen
 
         FontYomi(SIbairitu)
 
@@ -498,8 +498,8 @@ Partial Public Class mainF
         Scontent = Stitle
         ' The title font comes from PrintFontLen for this text and the box width, not from a fixed
         ' size.
-        Len = New PrintFontLen(Scontent, "ＭＳ Ｐゴシック", 10, CInt(SIendX - SItopX))
-        ObjContent = Len.ChSiseFont(e)
+        FontLen = New PrintFontLen(Scontent, "ＭＳ Ｐゴシック", 10, CInt(SIendX - SItopX))
+        ObjContent = FontLen.ChSiseFont(e)
 
         SIcenterX = CenterX(e, Scontent, ObjContent, SItopX, SIendX)
         SIcenterY = SItopY + (0.2) * SIbairitu
