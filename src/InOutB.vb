@@ -398,13 +398,10 @@ Partial Module InOutB
                     End If
                     dr = cm.ExecuteReader
                     ReseSetInOut(dr)
-                ElseIf lcut = 0 And Len(Sdata) > 0 And Bmsg Then
-                    MsgBox(Sdata & " が、データベースに見あたりません。")
                 End If
-            Else
-                If Len(Sdata) > 0 And Bmsg Then
-                    MsgBox(Sdata & " が、データベースに見あたりません。")
-                End If
+            End If
+            If lcut = 0 And Len(Sdata) > 0 And Bmsg Then
+                MsgBox(Sdata & " が、データベースに見あたりません。")
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -486,13 +483,9 @@ Partial Module InOutB
                     dr = cm.ExecuteReader
                     HotSetInOut(dr)
                 End If
-                If lcut = 0 And Len(Sdata) > 0 And Bmsg Then
-                    MsgBox(Sdata & " が、データベースに見あたりません。")
-                End If
-            Else
-                If Len(Sdata) > 0 And Bmsg Then
-                    MsgBox(Sdata & " が、データベースに見あたりません。")
-                End If
+            End If
+            If lcut = 0 And Len(Sdata) > 0 And Bmsg Then
+                MsgBox(Sdata & " が、データベースに見あたりません。")
             End If
         Catch ex As Exception
             'エラーが発生した時の処理
