@@ -13,12 +13,8 @@ Public Class DbStandInTests
         InitialB.BalwaysOpen = False
         InitialB.Bmsgbox = False
         InitialB.SstockDB_De = Path.Combine(Sdir, "Stock.mdb")
-        ' MAKE_STOCK_DB が最後に出す MsgBox を閉じる
-        Dim tm As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub() Application.OpenForms.Cast(Of Form).ToList().ForEach(Sub(f) f.Close())
-        tm.Start()
-        MainB.MAKE_STOCK_DB(InitialB.SstockDB_De)
-        tm.Dispose()
+        ' MAKE_STOCK_DB が最後に出す MsgBox は、画面のスレッドで出して Gui が閉じる（ほかのスレッドから X を使わない）
+        Ui(Sub() MainB.MAKE_STOCK_DB(InitialB.SstockDB_De))
         Con = MainB.OpenNewStockCON()
         Cmd = NewCmd("")
     End Sub

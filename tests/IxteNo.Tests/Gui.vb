@@ -73,6 +73,13 @@ Public Module Gui
     ''' </summary>
     Public Function FreshMain() As mainF
         Dim f As mainF = Nothing
+        ' 前のテストが閉じた画面（ShowDialog）のループが終わるまで待つ。そのループの中で新しい mainF を開かない
+        Dim busy = True
+        For i = 1 To 40
+            Ui(Sub() busy = Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Modal))
+            If Not busy Then Exit For
+            Thread.Sleep(50)
+        Next
         Ui(Sub()
                For Each o As Form In Application.OpenForms.Cast(Of Form)().ToList()
                    Answers.Enqueue("Yes")

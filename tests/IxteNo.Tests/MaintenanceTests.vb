@@ -3,9 +3,16 @@
 Public Class MaintenanceTests
 
     ' メニューを押す。ShowDialog は UI スレッドの後の順番で走るので、以後の Ui はその画面のループの中で動く。
-    ' Load の中のメッセージや進捗の画面が閉じる（ほかの画面が mainF だけになる）まで待つ
+    ' Load の中のメッセージや進捗の画面が閉じる（ほかの画面が mainF だけになる）まで待つ。
+    ' 前に閉じた画面のループが終わる（画面が mainF だけになる）までは押さない。押すとそのループの中で開き、前の画面が残る
     Private Shared Function Open(Of T As Form)(ByVal m As mainF, ByVal item As MenuItem) As T
         Dim f As T = Nothing
+        Dim n = 0
+        For i = 1 To 200
+            Ui(Sub() n = Application.OpenForms.Count)
+            If n = 1 Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
         Ui(Sub() m.BeginInvoke(New MethodInvoker(AddressOf item.PerformClick)))
         For i = 1 To 200
             Threading.Thread.Sleep(50)
