@@ -79,8 +79,8 @@ Module FunctionB
 						Exit For
 					End If
 				Next 
-				' If no label matches, Str2 stays Nothing and nothing is inserted at position 3,
-				' so the result is one character shorter than Sfuzui.
+				' 一致する名前がなければ3文字目は元のまま
+				If IsNothing(Str2) Then Str2 = Mid(Sfuzui, 3, 1)
 				Ssyuturyoku = Left(Sfuzui, 2) & Str2 & Mid(Sfuzui, 4)
 			End If
 		End If
@@ -338,7 +338,6 @@ Module FunctionB
     Public Function ARRAY_SEL(ByVal Sarray As String(,), ByVal I_id As Short, ByVal Sdata As String, ByVal Lstart As Short, ByVal Lend As Short) As Long
         ' Needs column I_id sorted ascending between Lstart and Lend by string comparison.
         Dim mp As Integer         ' 配列の中央位置を収める
-        Dim mpOld As Integer      ' 前回の中央位置
         Dim inid As Integer
         Dim insus As Integer      ' 進み具合
         Dim Surn As Long
@@ -346,22 +345,17 @@ Module FunctionB
         Surn = -1
         inid = Lstart
         insus = Lend
-        Do
+        ' 範囲は mp を除いて狭めるので、最初と最後の行も比べ、範囲が空になれば見つからない
+        Do While inid <= insus
             mp = (insus + inid) \ 2         ' 配列を半分にするポイントを計算
-            ' The bounds move to mp itself rather than past it, so the search ends when the
-            ' midpoint repeats. For example, Lstart 0 and Lend 10 give mp 5, then 2 or 7.
-            If mpOld = mp Then
-                Exit Do
-            End If
             If Sarray(I_id, mp) = Sdata Then
                 Surn = mp
                 Exit Do
             ElseIf Sarray(I_id, mp) > Sdata Then
-                insus = mp
+                insus = mp - 1
             Else
-                inid = mp
+                inid = mp + 1
             End If
-            mpOld = mp
         Loop
         Return Surn
     End Function

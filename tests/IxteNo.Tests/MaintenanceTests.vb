@@ -244,6 +244,18 @@ Public Class MaintenanceTests
         Shown("データを更新します。よろしいですか？", "医薬品を削除すると付随するすべてのデータが失われます。よろしいですか？", "データを削除します。")
     End Sub
 
+    ' 二分探索は範囲の最初と最後の行も見つけ、規制の名前が表になければコードの3文字目は元のまま
+    <Fact>
+    Public Sub CodeLookupsFindEdgeRowsAndKeepUnknownRegulation()
+        Dim a(,) As String = {{"a", "b", "c"}}
+        Assert.Equal(0L, FunctionB.ARRAY_SEL(a, 0, "a", 0, 1))
+        Assert.Equal(2L, FunctionB.ARRAY_SEL(a, 0, "c", 0, 2))
+        Assert.Equal(-1L, FunctionB.ARRAY_SEL(a, 0, "bb", 0, 2))
+        MainB.ReadKiseiDrugMain()
+        Assert.Equal("00200000000001", FunctionB.InvKiseiDrugFunc("毒薬", "00100000000001"))
+        Assert.Equal("00100000000001", FunctionB.InvKiseiDrugFunc("不明", "00100000000001"))
+    End Sub
+
     ' D2：厚労省マスタをフリガナで引いて、一件の候補をそのまま取り込む
     <Fact>
     Public Sub DrugAddFromMaster()
