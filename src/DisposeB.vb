@@ -781,6 +781,9 @@ Module DisposeB
                 FileClose(Ifile_No)
             End If
             System.Windows.Forms.MessageBox.Show(ex.Message)
+            If BtimerFlug = False Then
+                mainF.connectTI.Enabled = True  '止めたタイマーを再スタート
+            End If
             Return False        '処理を抜ける
             'あとはファイルが削除されるのを待つ
         Finally

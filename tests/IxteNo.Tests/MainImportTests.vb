@@ -68,6 +68,14 @@ Public Class MainImportTests
         Assert.Equal({"1|1||1|21"}, Booked())
         Assert.Equal({179.0, 300.0}, Stock())
         Assert.False(File.Exists(Ren.Replace("\", "/")))
+        ' 読込の途中のエラー（出力先がフォルダでない）の後も、タイマーは動き続ける
+        Ui(Sub()
+               InitialB.BconnectOut = True : InitialB.SconnectOutFolder = Ren
+               WriteRen("2")
+               Fire(f, "connectTI_Tick", f.connectTI)
+               InitialB.BconnectOut = False
+               Assert.True(f.connectTI.Enabled)
+           End Sub)
     End Sub
 
     ' M12：NSIPS の出庫（A）は伝票番号つきの出庫として引き、INDEX と DATA のファイルを消す
