@@ -340,7 +340,7 @@ L0:
             If Len(drugIdT.Text) > 0 And Len(drugNameT.Text) > 0 Then
                 ' Only a change in one of these fields triggers a write. If nothing changed, this
                 ' returns False with no message and the form stays in update mode.
-                If Trim(drugNameT.Text) <> Sdrug_name Or Trim(drugFuriganaT.Text) <> Sdrug_furi Or Trim(drugCodeT.Text) <> Sdrug_code Or InvTaniFunc(Trim(drugUnitCO.Text)) <> Sdrug_unit Or Val(drugYakkaT.Text) <> SIdrug_yakka Or Trim(drugKeikaT.Text) <> Sdrug_keika Or Trim(drugDataT.Text) <> Sdrug_data Or Format(Trim(drugRegiT.Text), "yyyy/MM/dd") <> Sdrug_regi Or drugAdoptCH.Checked <> Bdrug_adopt Then
+                If Trim(drugNameT.Text) <> Sdrug_name Or Trim(drugFuriganaT.Text) <> Sdrug_furi Or Trim(drugCodeT.Text) <> Sdrug_code Or InvTaniFunc(Trim(drugUnitCO.Text)) <> Sdrug_unit Or Val(drugYakkaT.Text) <> SIdrug_yakka Or Trim(drugKeikaT.Text) <> Sdrug_keika Or Trim(drugDataT.Text) <> Sdrug_data Or Format(Trim(drugRegiT.Text), "yyyy/MM/dd") <> Sdrug_regi Or Trim(drugStandardT.Text) <> Sdrug_standard Or Val(drugFlugT.Text) <> Idrug_flug Or drugAdoptCH.Checked <> Bdrug_adopt Then
                     If Trim(drugNameT.Text) <> Sdrug_name Then
                         If SameData(st_uoCON, "drugs", "DR_name", Trim(drugNameT.Text)) = True Then
                             MsgBox("同名の医薬品がすでに登録されています。_等の後ろに区別できる文字を入れてください。")
