@@ -912,9 +912,12 @@ ERR_BOX:
             SWHcond(2) = 1
         End If
 
-        ' Pairs get their own layouts: 5 for partner and category, 6 for partner and drug, 7 for
-        ' category and drug.
-        If Len(SWHtitle(1)) > 0 And Len(SWHtitle(0)) > 0 Then
+        ' All three filters get layout 8. Pairs get their own layouts: 5 for partner and category,
+        ' 6 for partner and drug, 7 for category and drug.
+        If Len(SWHtitle(1)) > 0 And Len(SWHtitle(0)) > 0 And Len(SWHtitle(2)) > 0 Then
+            SWHtitleSu = CSng(8)
+            SsumRow = "10,11,12,13"
+        ElseIf Len(SWHtitle(1)) > 0 And Len(SWHtitle(0)) > 0 Then
             SWHtitleSu = CSng(5)
             SsumRow = "11,12,13,14"
         ElseIf Len(SWHtitle(1)) > 0 And Len(SWHtitle(2)) > 0 Then
@@ -923,9 +926,6 @@ ERR_BOX:
         ElseIf Len(SWHtitle(0)) > 0 And Len(SWHtitle(2)) > 0 Then
             SWHtitleSu = CSng(7)
             SsumRow = "11,12,13,14"
-        ElseIf Len(SWHtitle(1)) > 0 And Len(SWHtitle(0)) > 0 And Len(SWHtitle(2)) > 0 Then
-            SWHtitleSu = CSng(8)
-            SsumRow = "10,11,12,13"
         End If
 
         '取得日付範囲設定

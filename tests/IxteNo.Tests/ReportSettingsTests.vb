@@ -298,6 +298,11 @@ Public Class ReportSettingsTests
             Assert.Equal("スズケン様 に関する、入庫履歴", q.titleT.Text)
             Assert.Equal(2, Grid(q).Length)
             Assert.Contains("|ムコスタ錠100mg|", Grid(q)(0))
+            ' 区分・相手先・医薬品の三つで絞ると、相手先も医薬品名も見出しに出し、表には出さない
+            Pick(q, q.quDiviCO, Nothing, "仕入")
+            Pick(q, q.quDrugCO0, Nothing, "ムコスタ")
+            q.practiceB.PerformClick()
+            Assert.StartsWith("No|入荷日|単位|", Heads(q))
         End Sub)
     End Sub
 
