@@ -1869,6 +1869,8 @@ ERR_BOX:
                         .Refresh() 'Mono は消した列をクリックまで描き直さないので、ここで描き直す
                         If Len(SsumRow) > 0 Then
                             SBcolumus = SsumRow
+                            ' 番号を丸ごと置き換えるため、前後をカンマで囲む（13 の中の 3 は置き換えない）
+                            SsumRow = "," & SsumRow & ","
                             Do While SBcolumus <> ""
                                 If InStr(SBcolumus, ",") > 0 Then
                                     SSrowAfter = SeekStrLeft(SBcolumus, ",", 1)
@@ -1885,16 +1887,16 @@ ERR_BOX:
                                     SSnumStr = Format(SSnum, "")
                                     If SSnumStr = SSrowAfter Then
                                         If SSnum > e.ColumnIndex + 1 Then
-                                            SsumRow = SsumRow.Replace(SSnumStr, Format(SSnum - 1, ""))
+                                            SsumRow = SsumRow.Replace("," & SSnumStr & ",", "," & Format(SSnum - 1, "") & ",")
                                         ElseIf SSnum = e.ColumnIndex + 1 Then
                                             If OLD_index = True Then
-                                                SsumRow = SsumRow.Replace(SSnumStr, "")
+                                                SsumRow = SsumRow.Replace("," & SSnumStr & ",", ",,")
                                                 SBnum -= 1
                                             ElseIf SSnum = .ColumnCount Then
-                                                SsumRow = SsumRow.Replace(SSnumStr, "")
+                                                SsumRow = SsumRow.Replace("," & SSnumStr & ",", ",,")
                                                 SBnum -= 1
                                             Else
-                                                SsumRow = SsumRow.Replace(SSnumStr, Format(SSnum - 1, ""))
+                                                SsumRow = SsumRow.Replace("," & SSnumStr & ",", "," & Format(SSnum - 1, "") & ",")
                                             End If
                                         End If
                                         OLD_index = True
@@ -1902,6 +1904,7 @@ ERR_BOX:
                                     End If
                                 Next SSnum
                             Loop
+                            SsumRow = Mid(SsumRow, 2, Len(SsumRow) - 2)
                             ' If fewer than two entries matched, SsumRow is cleared and nothing is
                             ' totalled.
                             If SBnum < 2 Then SsumRow = ""

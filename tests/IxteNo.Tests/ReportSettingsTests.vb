@@ -276,8 +276,19 @@ Public Class ReportSettingsTests
                 GetType(DataGridView).GetMethod(h, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.queryShowDGV, {m})
             Next
             Assert.Equal("No|医薬品名|最終更新日|出庫回数|出庫数量|後発数量|単位|薬価|在庫数|金額|税額|税込金額|印", Heads(q))
+            ' 合計する列の番号は丸ごと一つ下がる（13 の中の 3 は書き換えない）
+            MainB.Btyou_VD = True
+            q.practiceB.PerformClick()
+            Answers.Enqueue("Yes")
+            r = q.queryShowDGV.GetCellDisplayRectangle(0, -1, False)
+            m = New MouseEventArgs(MouseButtons.Right, 1, r.X + 5, r.Y + 5, 0)
+            For Each h In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                GetType(DataGridView).GetMethod(h, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.queryShowDGV, {m})
+            Next
+            MainB.Btyou_VD = False
+            Assert.Equal("2,3,4,5,6,8,9,10,11,12", GetType(queryF).GetField("SsumRow", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(q))
         End Sub)
-        Assert.Equal({"後発回数 列を削除しますか?"}, Messages)
+        Assert.Equal({"後発回数 列を削除しますか?", "No 列を削除しますか?"}, Messages)
     End Sub
 
     ''' <summary>日付と相手先の条件：入庫の集計は期間と相手先で絞られ、見出しにそれが出る。</summary>
