@@ -404,10 +404,10 @@ Err_sqlF_Load:
 #Region "保存データーの検索"
     Private Sub aa_SqlData(ByVal Sdata As String)
 
-        ' No Exit For, so if the title occurs more than once, the last matching record sets
-        ' SHarrayNo and the S_ values. The state field is not compared.
+        ' No Exit For, so if the title occurs more than once in the chosen state, the last
+        ' matching record sets SHarrayNo and the S_ values. Records of other states are skipped.
         For I_cnt As Short = 0 To UBound(Ssql)
-            If Sdata = SeekStrRight(Ssql(I_cnt), "|", 2) Then
+            If Sdata = SeekStrRight(Ssql(I_cnt), "|", 2) And Istate = Val(SeekStrRight(Ssql(I_cnt), "|", 1)) Then
 
                 SHarrayNo = I_cnt
 

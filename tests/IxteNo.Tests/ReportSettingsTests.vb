@@ -415,6 +415,13 @@ Public Class ReportSettingsTests
             End Sub)
             Assert.Equal(If(t = "在庫一覧", {saved(1)}, New String() {}), IO.File.ReadAllLines(SqlDat))
         Next
+        ' 同じクエリ名が入庫にもあるとき、在庫で選べば在庫のクエリを開く
+        IO.File.WriteAllLines(SqlDat, {saved(0), "|2|在庫一覧|数量||数量|nyuko.csv|"})
+        Open(Of sqlF)(f.sqlM, Sub(q)
+            q.stockB.PerformClick()
+            Pick(q, q.titleCO, "titleCO_SelectionChangeCommitted", "在庫一覧")
+            Assert.Equal("zaiko.csv", q.fileNameT.Text)
+        End Sub)
     End Sub
 
     ''' <summary>クエリ名のないクエリは追加されない（コードのメッセージで断る）。</summary>
