@@ -396,7 +396,7 @@ Partial Module InOutB
         Catch Sms As System.Exception
             ' Connection becomes Nothing once the transaction has been committed or rolled back,
             ' so rollback is tried only while it is still open.
-            If Ctrans.Connection IsNot Nothing Then Ctrans.Rollback()
+            If Ctrans IsNot Nothing AndAlso Ctrans.Connection IsNot Nothing Then Ctrans.Rollback()
             ' The caller gets False and this message, not the exception.
             MessageBox.Show(Sms.Message)
         Finally

@@ -616,7 +616,7 @@ Partial Module InOutB
 
             ' After Commit the transaction's Connection is Nothing, so this check skips Rollback
             ' when the failure comes after the commit.
-            If yoleTRAN.Connection IsNot Nothing Then
+            If yoleTRAN IsNot Nothing AndAlso yoleTRAN.Connection IsNot Nothing Then
                 yoleTRAN.Rollback()
             End If
 
@@ -767,7 +767,7 @@ Partial Module InOutB
         Catch ex As Exception
 
             ' An exception rolls back the order header and every line added so far.
-            If oleTRAN.Connection IsNot Nothing Then
+            If oleTRAN IsNot Nothing AndAlso oleTRAN.Connection IsNot Nothing Then
                 oleTRAN.Rollback()
             End If
 

@@ -90,4 +90,17 @@ Public Class DbStandInTests
         Assert.Equal(1, Count("stocks WHERE ST_dr_ID=" & Idr2 & " AND ST_number=20 AND ST_regulations=0"))
     End Sub
 
+    ' 伝票の保存・削除は、トランザクションが始まらない（接続が開いていない）ときも例外を投げずに知らせて False を返す
+    <Fact>
+    Public Sub SlipWithoutOpenConnectionReportsFailure()
+        Dim closed = Activator.CreateInstance(GetType(MainB).Assembly.GetType("System.Data.OleDb.OleDbConnection"))
+        Messages.Clear()
+        Ui(Sub()
+               Assert.False(InOutB.OrderAddInOut(closed))
+               Assert.False(InOutB.EnterAddInOut(closed))
+               Assert.False(InOutB.OutDeleteInOut(closed, 1))
+           End Sub)
+        Assert.Equal(3, Messages.Count)
+    End Sub
+
 End Class
