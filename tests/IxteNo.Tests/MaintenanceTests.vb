@@ -3,7 +3,7 @@
 Public Class MaintenanceTests
 
     ' メニューを押す。ShowDialog は UI スレッドの後の順番で走るので、以後の Ui はその画面のループの中で動く。
-    ' Load の中のメッセージや進捗の画面が閉じる（ほかの画面が mainF だけになる）まで待つ。
+    ' Load の中のメッセージや進捗の画面が閉じる（ほかの画面が mainF と T だけになる）まで待ち、新しい方の T を返す。
     ' 前に閉じた画面のループが終わる（画面が mainF だけになる）までは押さない。押すとそのループの中で開き、前の画面が残る
     Private Shared Function Open(Of T As Form)(ByVal m As mainF, ByVal item As MenuItem) As T
         Dim f As T = Nothing
@@ -13,10 +13,12 @@ Public Class MaintenanceTests
             If n = 1 Then Exit For
             Threading.Thread.Sleep(50)
         Next
+        Dim k = 0
+        Ui(Sub() k = Application.OpenForms.OfType(Of T).Count())
         Ui(Sub() m.BeginInvoke(New MethodInvoker(AddressOf item.PerformClick)))
         For i = 1 To 200
             Threading.Thread.Sleep(50)
-            Ui(Sub() If Application.OpenForms.Count = 2 Then f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible))
+            Ui(Sub() If Application.OpenForms.Cast(Of Form).All(Function(x) TypeOf x Is mainF OrElse TypeOf x Is T) AndAlso Application.OpenForms.OfType(Of T).Count() > k Then f = Application.OpenForms.OfType(Of T).LastOrDefault(Function(x) x.Visible))
             If f IsNot Nothing Then Return f
         Next
         Dim names = ""
