@@ -268,23 +268,21 @@ Public Class ReportSettingsTests
         Open(Of queryF)(Data().stockQueryM, Sub(q)
             q.abcB.PerformClick()
             q.practiceB.PerformClick()
-            Answers.Enqueue("Yes")
-            ' 見出しを右ボタンでクリックする（押す・離す・クリック。表自身がイベントを起こす）
-            Dim r = q.queryShowDGV.GetCellDisplayRectangle(5, -1, False)
-            Dim m As New MouseEventArgs(MouseButtons.Right, 1, r.X + 5, r.Y + 5, 0)
-            For Each h In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-                GetType(DataGridView).GetMethod(h, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.queryShowDGV, {m})
-            Next
+            ' 列 col の見出しを右ボタンでクリックし（押す・離す・クリック。表自身がイベントを起こす）、「はい」と答える
+            Dim rightClick = Sub(col As Integer)
+                                 Answers.Enqueue("Yes")
+                                 Dim r = q.queryShowDGV.GetCellDisplayRectangle(col, -1, False)
+                                 Dim m As New MouseEventArgs(MouseButtons.Right, 1, r.X + 5, r.Y + 5, 0)
+                                 For Each h In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                                     GetType(DataGridView).GetMethod(h, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.queryShowDGV, {m})
+                                 Next
+                             End Sub
+            rightClick(5)
             Assert.Equal("No|医薬品名|最終更新日|出庫回数|出庫数量|後発数量|単位|薬価|在庫数|金額|税額|税込金額|印", Heads(q))
             ' 合計する列の番号は丸ごと一つ下がる（13 の中の 3 は書き換えない）
             MainB.Btyou_VD = True
             q.practiceB.PerformClick()
-            Answers.Enqueue("Yes")
-            r = q.queryShowDGV.GetCellDisplayRectangle(0, -1, False)
-            m = New MouseEventArgs(MouseButtons.Right, 1, r.X + 5, r.Y + 5, 0)
-            For Each h In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-                GetType(DataGridView).GetMethod(h, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.queryShowDGV, {m})
-            Next
+            rightClick(0)
             MainB.Btyou_VD = False
             Assert.Equal("2,3,4,5,6,8,9,10,11,12", GetType(queryF).GetField("SsumRow", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(q))
         End Sub)
