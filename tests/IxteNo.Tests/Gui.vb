@@ -87,6 +87,11 @@ Public Module Gui
                    o.Dispose()
                Next
                Answers.Clear()
+               Dialog = Nothing
+               ' 前のテストの残りの Graphics・Font などは、ここで（UI スレッドが待つ間に）ファイナライザに片付けさせる。
+               ' （CI で、画面を動かす最中にファイナライザのスレッドがヒープの破損 free(): invalid next size で落ちた）
+               GC.Collect()
+               GC.WaitForPendingFinalizers()
                For Each c In {MainB.stockConnect, MainB.medisConnect, MainB.reseConnect}
                    c.Close()
                Next
