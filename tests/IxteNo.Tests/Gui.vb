@@ -67,6 +67,17 @@ Public Module Gui
         Next
     End Sub
 
+    ''' <summary>cond を UI スレッドで調べ、真になるまで 50 ミリ秒おきに tries 回まで待つ。真になれば True。</summary>
+    Public Function WaitFor(ByVal cond As Func(Of Boolean), ByVal tries As Integer) As Boolean
+        For i = 1 To tries
+            Dim ok = False
+            Ui(Sub() ok = cond())
+            If ok Then Return True
+            Thread.Sleep(50)
+        Next
+        Return False
+    End Function
+
     ''' <summary>
     ''' 開いている画面を閉じ、データフォルダを空にして mainF（プログラムが起動する既定のインスタンス）を開く。
     ''' テストの作ったフォルダでなければ（印の ixteno.test がなければ）、それまでのデータフォルダを ixteno.bak-日時 に退避する。
@@ -74,12 +85,7 @@ Public Module Gui
     Public Function FreshMain() As mainF
         Dim f As mainF = Nothing
         ' 前のテストが閉じた画面（ShowDialog）のループが終わるまで待つ。そのループの中で新しい mainF を開かない
-        Dim busy = True
-        For i = 1 To 40
-            Ui(Sub() busy = Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Modal))
-            If Not busy Then Exit For
-            Thread.Sleep(50)
-        Next
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Modal), 40)
         Ui(Sub()
                For Each o As Form In Application.OpenForms.Cast(Of Form)().ToList()
                    Answers.Enqueue("Yes")

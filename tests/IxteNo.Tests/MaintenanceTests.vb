@@ -7,20 +7,14 @@ Public Class MaintenanceTests
     ' 前に閉じた画面のループが終わる（画面が mainF だけになる）までは押さない。押すとそのループの中で開き、前の画面が残る
     Private Shared Function Open(Of T As Form)(ByVal m As mainF, ByVal item As MenuItem) As T
         Dim f As T = Nothing
-        Dim n = 0
-        For i = 1 To 200
-            Ui(Sub() n = Application.OpenForms.Count)
-            If n = 1 Then Exit For
-            Threading.Thread.Sleep(50)
-        Next
+        WaitFor(Function() Application.OpenForms.Count = 1, 200)
         Dim k = 0
         Ui(Sub() k = Application.OpenForms.OfType(Of T).Count())
         Ui(Sub() m.BeginInvoke(New MethodInvoker(AddressOf item.PerformClick)))
-        For i = 1 To 200
-            Threading.Thread.Sleep(50)
-            Ui(Sub() If Application.OpenForms.Cast(Of Form).All(Function(x) TypeOf x Is mainF OrElse TypeOf x Is T) AndAlso Application.OpenForms.OfType(Of T).Count() > k Then f = Application.OpenForms.OfType(Of T).LastOrDefault(Function(x) x.Visible))
-            If f IsNot Nothing Then Return f
-        Next
+        If WaitFor(Function()
+                       If Application.OpenForms.Cast(Of Form).All(Function(x) TypeOf x Is mainF OrElse TypeOf x Is T) AndAlso Application.OpenForms.OfType(Of T).Count() > k Then f = Application.OpenForms.OfType(Of T).LastOrDefault(Function(x) x.Visible)
+                       Return f IsNot Nothing
+                   End Function, 200) Then Return f
         Dim names = ""
         Ui(Sub() names = String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
         Throw New Exception(GetType(T).Name & " が開かない " & names)
